@@ -1,4 +1,4 @@
-Imports AK.MultiBaseCS.BaseClasses
+Imports NORNERIO.MultiBaseCS.BaseClasses
 
 Public Class Service_BenutzerSQL
 
@@ -26,13 +26,13 @@ Public Class Service_BenutzerSQL
 #End Region
 #Region "Private Methods"
     Private Sub cmdAddSQL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUserSQLAdd.Click
-        Dim oFrmInput As New AK.Standard.Components.Forms.DevEx.frmInput
+        Dim oFrmInput As New NORNERIO.Standard.Components.Forms.DevEx.frmInput
         With oFrmInput
             .Title = "MultiBaseCS Service-Konfiguration"
             .HeaderText = "Benutzerdefiniertes SQL-Statement"
             .Caption = "Bitte geben Sie Ihr benutzerdefiniertes SQL-Statement ein."
             .IsShowCaption = True
-            .InputType = AK.Standard.Components.Forms.DevEx.frmInput.eInputType.TextBoxMemo
+            .InputType = NORNERIO.Standard.Components.Forms.DevEx.frmInput.eInputType.TextBoxMemo
             .Height = 500 : .Width = 600
         End With
         If oFrmInput.ShowDialog = Windows.Forms.DialogResult.OK Then

@@ -24,9 +24,9 @@ Partial Class Service_Cloud
     Private Sub InitializeComponent()
         Me.PanelCloud = New DevExpress.XtraEditors.XtraUserControl()
         Me.cmdCloudCheckUserData = New DevExpress.XtraEditors.SimpleButton()
-        Me.txtCloudUsername = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.cboCloudModus = New AK.Standard.Controls.DevEx.EingabeComboListBox()
-        Me.txtPicturePath = New AK.Standard.Controls.DevEx.EingabeFileDialog()
+        Me.txtCloudUsername = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.cboCloudModus = New NORNERIO.Standard.Controls.DevEx.EingabeComboListBox()
+        Me.txtPicturePath = New NORNERIO.Standard.Controls.DevEx.EingabeFileDialog()
         Me.cmdCloudResetDownload = New DevExpress.XtraEditors.SimpleButton()
         Me.chkSyncAllMonitoring = New DevExpress.XtraEditors.CheckEdit()
         Me.chkSyncAllGeometrie = New DevExpress.XtraEditors.CheckEdit()
@@ -124,7 +124,7 @@ Partial Class Service_Cloud
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtPicturePath.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.txtPicturePath.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.txtPicturePath.DialogType = AK.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowser
+        Me.txtPicturePath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowser
         Me.txtPicturePath.FileDialog_FileFilter = "Alle Dateien|*.*"
         Me.txtPicturePath.FileDialog_FilterIndex = 1
         Me.txtPicturePath.FileDialog_FolderBrowserDescription = "Bitte wählen Sie ein Verzeichnis aus."
@@ -242,7 +242,7 @@ Partial Class Service_Cloud
 
     End Sub
     Friend WithEvents PanelCloud As DevExpress.XtraEditors.XtraUserControl
-    Friend WithEvents txtPicturePath As AK.Standard.Controls.DevEx.EingabeFileDialog
+    Friend WithEvents txtPicturePath As NORNERIO.Standard.Controls.DevEx.EingabeFileDialog
     Friend WithEvents cmdCloudResetDownload As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents chkSyncAllMonitoring As DevExpress.XtraEditors.CheckEdit
     Friend WithEvents chkSyncAllGeometrie As DevExpress.XtraEditors.CheckEdit
@@ -252,8 +252,8 @@ Partial Class Service_Cloud
     Friend WithEvents cmdCloudEditUserData As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents cmdCloudResetUpload As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents chkDoWork_Cloud As DevExpress.XtraEditors.CheckEdit
-    Friend WithEvents txtCloudUsername As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents cboCloudModus As AK.Standard.Controls.DevEx.EingabeComboListBox
+    Friend WithEvents txtCloudUsername As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents cboCloudModus As NORNERIO.Standard.Controls.DevEx.EingabeComboListBox
     Friend WithEvents cmdCloudCheckUserData As DevExpress.XtraEditors.SimpleButton
 
 End Class

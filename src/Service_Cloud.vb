@@ -1,6 +1,6 @@
-Imports AK.Standard
-Imports AK.Standard.Components
-Imports AK.Standard.BaseClasses
+Imports NORNERIO.Standard
+Imports NORNERIO.Standard.Components
+Imports NORNERIO.Standard.BaseClasses
 
 ''' <summary>
 ''' Settings panel for one service item. LoadSelectedItemData copies the item into the controls and
@@ -11,7 +11,7 @@ Public Class Service_Cloud
 
 #Region "Properties"
 
-    Private _Application As AK.MultiBaseCS.BaseClasses.clsApplication
+    Private _Application As NORNERIO.MultiBaseCS.BaseClasses.clsApplication
     Private _ConnectionString As String = ""
     ''' <summary>
     ''' True while values are set from code, so the SyncAll CheckedChanged handlers skip their
@@ -34,7 +34,7 @@ Public Class Service_Cloud
     ''' The parameters are ByRef so a handler can supply the proxy and the connection-check setting.
     ''' With no handler attached, Proxy stays Nothing and IsCheckWebConnection stays False.
     ''' </summary>
-    Public Event CloudCheck(ByRef oProxy As AK.Standard.BaseClasses.clsProxyProperties, ByRef IsCheckWebConnection As Boolean)
+    Public Event CloudCheck(ByRef oProxy As NORNERIO.Standard.BaseClasses.clsProxyProperties, ByRef IsCheckWebConnection As Boolean)
     Public Event DoShowTaskDialog(ByVal WindowTitle As String, ByVal MainInstruction As String, ByVal Icon As Microsoft.Samples.TaskDialogIcon, ByVal Content As String)
 
 #End Region
@@ -87,7 +87,7 @@ Public Class Service_Cloud
         _IsShowInfoUpload = False
     End Sub
 
-    Public Sub LoadSelectedItemData(ByVal oLoadedItem As AK.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
+    Public Sub LoadSelectedItemData(ByVal oLoadedItem As NORNERIO.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
         _Application = oLoadedItem.Application
         _ConnectionString = oLoadedItem.ConnectionString
         _LoadData = True
@@ -106,7 +106,7 @@ Public Class Service_Cloud
         ' An empty stored password is kept as "" and is not passed to Decrypt.
         Me.txtCloudUsername.Tag = ""
         If oLoadedItem.Cloud_Password.Trim <> "" Then
-            Me.txtCloudUsername.Tag = AK.Standard.Components.clsGlobalFunctions.Decrypt(oLoadedItem.Cloud_Password)
+            Me.txtCloudUsername.Tag = NORNERIO.Standard.Components.clsGlobalFunctions.Decrypt(oLoadedItem.Cloud_Password)
         End If
 
         ' The warning flags are reset after loading, so each warning can appear again for this
@@ -117,11 +117,11 @@ Public Class Service_Cloud
         _IsShowInfoUpload = False
     End Sub
 
-    Public Sub SaveSelectedItemData(ByVal oLoadedItem As AK.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
+    Public Sub SaveSelectedItemData(ByVal oLoadedItem As NORNERIO.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
         oLoadedItem.DoWork_Cloud = Me.chkDoWork_Cloud.Checked
         oLoadedItem.Cloud_UserName = Me.txtCloudUsername.Value
         ' The password is re-encrypted from Tag on every save, even when it has not changed.
-        oLoadedItem.Cloud_Password = AK.Standard.Components.clsGlobalFunctions.Encrypt(Me.txtCloudUsername.Tag.ToString)
+        oLoadedItem.Cloud_Password = NORNERIO.Standard.Components.clsGlobalFunctions.Encrypt(Me.txtCloudUsername.Tag.ToString)
         oLoadedItem.Cloud_SyncAllMasterData = Me.chkSyncAllMasterData.Checked
         oLoadedItem.Cloud_SyncAllAufnahmen = Me.chkSyncAllAufnahmen.Checked
         oLoadedItem.Cloud_SyncAllGeometrie = Me.chkSyncAllGeometrie.Checked
@@ -130,9 +130,9 @@ Public Class Service_Cloud
 
         ' Falls back to mode 1 (Synchronisation) when the combo value is not numeric, for example
         ' when it is empty.
-        oLoadedItem.Cloud_Modus = CType(1, AK.MultiBaseCS.BaseClasses.clsCloudSync.eCloudModus)
-        If AK.Standard.BaseClasses.clsGlobalFunctions.IsNumber(Me.cboCloudModus.Value) Then
-            oLoadedItem.Cloud_Modus = CType(Me.cboCloudModus.Value, AK.MultiBaseCS.BaseClasses.clsCloudSync.eCloudModus)
+        oLoadedItem.Cloud_Modus = CType(1, NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync.eCloudModus)
+        If NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(Me.cboCloudModus.Value) Then
+            oLoadedItem.Cloud_Modus = CType(Me.cboCloudModus.Value, NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync.eCloudModus)
         End If
 
         oLoadedItem.PicturePath = Me.txtPicturePath.Value.Trim
@@ -144,7 +144,7 @@ Public Class Service_Cloud
     ''' </summary>
     Private Sub cmdCloudEditUserData_Click(sender As Object, e As EventArgs) Handles cmdCloudEditUserData.Click
 
-        Dim frm As AK.Standard.Components.Forms.DevEx.frmLogin = New AK.Standard.Components.Forms.DevEx.frmLogin
+        Dim frm As NORNERIO.Standard.Components.Forms.DevEx.frmLogin = New NORNERIO.Standard.Components.Forms.DevEx.frmLogin
         With frm
             .Text = "MultiBaseCS Service-Konfiguration"
             .HeaderText = "MultiBaseCS Benutzerkonto"
@@ -175,7 +175,7 @@ Public Class Service_Cloud
     ''' </summary>
     Private Function CheckLoginData() As Boolean
         Dim Proxy As clsProxyProperties = Nothing
-        Dim oCloudService As AK.MultiBaseCS.BaseClasses.clsCloudService
+        Dim oCloudService As NORNERIO.MultiBaseCS.BaseClasses.clsCloudService
         Dim IsCheckWebConnection As Boolean = False
         Dim ErrCode As Integer
 
@@ -190,7 +190,7 @@ Public Class Service_Cloud
         Dim newCloudID As Integer
 
         Dim mandateData As DataSet = Nothing
-        Dim fSel As AK.Standard.Components.Forms.DevEx.frmListSearch = Nothing
+        Dim fSel As NORNERIO.Standard.Components.Forms.DevEx.frmListSearch = Nothing
 
         Try
             If Me.txtCloudUsername.Value.Trim = "" Then
@@ -211,7 +211,7 @@ Public Class Service_Cloud
             RaiseEvent CloudCheck(Proxy, IsCheckWebConnection)
             _Application.Proxy.SetProxy(Proxy)
 
-            oCloudService = New AK.MultiBaseCS.BaseClasses.clsCloudService(_Application)
+            oCloudService = New NORNERIO.MultiBaseCS.BaseClasses.clsCloudService(_Application)
             With oCloudService
                 .IsCheckWebConnection = IsCheckWebConnection
                 .IsQueryLogin = False
@@ -242,7 +242,7 @@ Public Class Service_Cloud
 
                 'Let the user select which cloud of this account should be used
                 If Not mandateData Is Nothing Then
-                    fSel = New AK.Standard.Components.Forms.DevEx.frmListSearch
+                    fSel = New NORNERIO.Standard.Components.Forms.DevEx.frmListSearch
                     With fSel
                         .SortedColumn = "Bezeichnung"
                         .Datatable = mandateData.Tables(0)
@@ -348,7 +348,7 @@ Public Class Service_Cloud
     ''' built from the item's connection string. Reports success only if every table was reset.
     ''' </summary>
     Private Sub cmdCloudResetUpload_Click(sender As Object, e As EventArgs) Handles cmdCloudResetUpload.Click
-        Dim oCloudSync As AK.MultiBaseCS.BaseClasses.clsCloudSync
+        Dim oCloudSync As NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync
         Dim oCN As Object = Nothing
 
         Dim bln As Boolean = True
@@ -360,7 +360,7 @@ Public Class Service_Cloud
             Exit Sub
         End If
 
-        oCloudSync = New AK.MultiBaseCS.BaseClasses.clsCloudSync(_Application)
+        oCloudSync = New NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync(_Application)
         With oCloudSync
             For i = 0 To .CloudTables.Count - 1
                 ' VB's And does not short-circuit, so every table is still attempted after an
@@ -383,7 +383,7 @@ Public Class Service_Cloud
     ''' Counterpart of the upload reset. Each table's ID_Parameter is passed along with its name.
     ''' </summary>
     Private Sub cmdCloudResetDownload_Click(sender As Object, e As EventArgs) Handles cmdCloudResetDownload.Click
-        Dim oCloudSync As AK.MultiBaseCS.BaseClasses.clsCloudSync
+        Dim oCloudSync As NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync
         Dim oCN As Object = Nothing
 
         Dim bln As Boolean = True
@@ -395,7 +395,7 @@ Public Class Service_Cloud
             Exit Sub
         End If
 
-        oCloudSync = New AK.MultiBaseCS.BaseClasses.clsCloudSync(_Application)
+        oCloudSync = New NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync(_Application)
         With oCloudSync
             For i = 0 To .CloudTables.Count - 1
                 ' As above, a failed table does not stop the remaining ones.

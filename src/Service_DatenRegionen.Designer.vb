@@ -23,11 +23,11 @@ Partial Class Service_DatenRegionen
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.PanelDatenRegionen = New DevExpress.XtraEditors.XtraUserControl()
-        Me.txtDatenRegionenMaxDistanceBundesland = New AK.Standard.Controls.DevEx.EingabeText()
+        Me.txtDatenRegionenMaxDistanceBundesland = New NORNERIO.Standard.Controls.DevEx.EingabeText()
         Me.chkDoWork_DatenRegionenBundesland = New DevExpress.XtraEditors.CheckEdit()
-        Me.txtDatenRegionenMaxDistance = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.txtDatenRegionenShapeField = New AK.Standard.Controls.DevEx.EingabeComboListBox()
-        Me.txtDatenRegionenShapeFile = New AK.Standard.Controls.DevEx.EingabeFileDialog()
+        Me.txtDatenRegionenMaxDistance = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.txtDatenRegionenShapeField = New NORNERIO.Standard.Controls.DevEx.EingabeComboListBox()
+        Me.txtDatenRegionenShapeFile = New NORNERIO.Standard.Controls.DevEx.EingabeFileDialog()
         Me.cmdResetDatenRegionen = New DevExpress.XtraEditors.SimpleButton()
         Me.chkDoWork_DatenRegionen = New DevExpress.XtraEditors.CheckEdit()
         Me.PanelDatenRegionen.SuspendLayout()
@@ -140,7 +140,7 @@ Partial Class Service_DatenRegionen
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtDatenRegionenShapeFile.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.txtDatenRegionenShapeFile.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.txtDatenRegionenShapeFile.DialogType = AK.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.File_OpenDialog
+        Me.txtDatenRegionenShapeFile.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.File_OpenDialog
         Me.txtDatenRegionenShapeFile.FileDialog_FileFilter = "ESRI-Shapedateien (*.shp)|*.shp"
         Me.txtDatenRegionenShapeFile.FileDialog_FilterIndex = 1
         Me.txtDatenRegionenShapeFile.FileDialog_FolderBrowserDescription = "Bitte wählen Sie ein Verzeichnis aus."
@@ -197,11 +197,11 @@ Partial Class Service_DatenRegionen
 
 
     Friend WithEvents PanelDatenRegionen As DevExpress.XtraEditors.XtraUserControl
-    Friend WithEvents txtDatenRegionenMaxDistanceBundesland As AK.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtDatenRegionenMaxDistanceBundesland As NORNERIO.Standard.Controls.DevEx.EingabeText
     Friend WithEvents chkDoWork_DatenRegionenBundesland As DevExpress.XtraEditors.CheckEdit
-    Friend WithEvents txtDatenRegionenMaxDistance As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents txtDatenRegionenShapeField As AK.Standard.Controls.DevEx.EingabeComboListBox
-    Friend WithEvents txtDatenRegionenShapeFile As AK.Standard.Controls.DevEx.EingabeFileDialog
+    Friend WithEvents txtDatenRegionenMaxDistance As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtDatenRegionenShapeField As NORNERIO.Standard.Controls.DevEx.EingabeComboListBox
+    Friend WithEvents txtDatenRegionenShapeFile As NORNERIO.Standard.Controls.DevEx.EingabeFileDialog
     Friend WithEvents cmdResetDatenRegionen As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents chkDoWork_DatenRegionen As DevExpress.XtraEditors.CheckEdit
 

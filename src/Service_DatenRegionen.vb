@@ -1,7 +1,7 @@
-Imports AK.MultiBaseCS.BaseClasses
-Imports AK.Standard.GIS
-Imports AK.Standard.Components
-Imports AK.Standard.BaseClasses
+Imports NORNERIO.MultiBaseCS.BaseClasses
+Imports NORNERIO.Standard.GIS
+Imports NORNERIO.Standard.Components
+Imports NORNERIO.Standard.BaseClasses
 Imports DotSpatial.Data
 Imports System.IO
 

@@ -24,17 +24,17 @@ Partial Class Service_DatenTransferTransponiert
     Private Sub InitializeComponent()
         Me.PanelDatenTransfer = New DevExpress.XtraEditors.XtraUserControl()
         Me.cmdResetDatenTransfer = New DevExpress.XtraEditors.SimpleButton()
-        Me.txtDatenTransferJahrBis = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.txtDatenTransferJahrVon = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.txtDatenTransferSchemaName = New AK.Standard.Controls.DevEx.EingabeText()
+        Me.txtDatenTransferJahrBis = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.txtDatenTransferJahrVon = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.txtDatenTransferSchemaName = New NORNERIO.Standard.Controls.DevEx.EingabeText()
         Me.cmdFieldRename = New DevExpress.XtraEditors.SimpleButton()
-        Me.cboDatenTransferEPSG = New AK.Standard.GIS.Controls.DevEx.Combo_EPSG()
+        Me.cboDatenTransferEPSG = New NORNERIO.Standard.GIS.Controls.DevEx.Combo_EPSG()
         Me.cmdFieldRemove = New DevExpress.XtraEditors.SimpleButton()
         Me.cmdFieldAdd = New DevExpress.XtraEditors.SimpleButton()
         Me.lblDatenTransferFields = New DevExpress.XtraEditors.LabelControl()
-        Me.txtDatenTransferWhereClause = New AK.Standard.Controls.DevEx.EingabeTextMemo()
-        Me.txtDatenTransferTableName = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.txtDatenTransferConnectionString = New AK.Standard.Controls.DevEx.EingabeTextButton()
+        Me.txtDatenTransferWhereClause = New NORNERIO.Standard.Controls.DevEx.EingabeTextMemo()
+        Me.txtDatenTransferTableName = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.txtDatenTransferConnectionString = New NORNERIO.Standard.Controls.DevEx.EingabeTextButton()
         Me.chkDoWork_DatenTransfer = New DevExpress.XtraEditors.CheckEdit()
         Me.lstFields = New DevExpress.XtraEditors.ListBoxControl()
         Me.PanelDatenTransfer.SuspendLayout()
@@ -149,7 +149,7 @@ Partial Class Service_DatenTransferTransponiert
         Me.cboDatenTransferEPSG.AllowedSystems = ""
         Me.cboDatenTransferEPSG.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cboDatenTransferEPSG.EPSG = CType(2397, AK.Standard.GIS.clsCoordinateSystems.eKnownEPSGSystems)
+        Me.cboDatenTransferEPSG.EPSG = CType(2397, NORNERIO.Standard.GIS.clsCoordinateSystems.eKnownEPSGSystems)
         Me.cboDatenTransferEPSG.IsLabelBold = False
         Me.cboDatenTransferEPSG.IsLabelVisible = True
         Me.cboDatenTransferEPSG.Label = "Referenzsystem"
@@ -285,19 +285,19 @@ Partial Class Service_DatenTransferTransponiert
 
     End Sub
     Friend WithEvents PanelDatenTransfer As DevExpress.XtraEditors.XtraUserControl
-    Friend WithEvents txtDatenTransferWhereClause As AK.Standard.Controls.DevEx.EingabeTextMemo
-    Friend WithEvents txtDatenTransferTableName As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents txtDatenTransferConnectionString As AK.Standard.Controls.DevEx.EingabeTextButton
+    Friend WithEvents txtDatenTransferWhereClause As NORNERIO.Standard.Controls.DevEx.EingabeTextMemo
+    Friend WithEvents txtDatenTransferTableName As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtDatenTransferConnectionString As NORNERIO.Standard.Controls.DevEx.EingabeTextButton
     Friend WithEvents chkDoWork_DatenTransfer As DevExpress.XtraEditors.CheckEdit
     Friend WithEvents lblDatenTransferFields As DevExpress.XtraEditors.LabelControl
     Friend WithEvents cmdFieldRemove As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents cmdFieldAdd As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents lstFields As DevExpress.XtraEditors.ListBoxControl
-    Friend WithEvents cboDatenTransferEPSG As AK.Standard.GIS.Controls.DevEx.Combo_EPSG
+    Friend WithEvents cboDatenTransferEPSG As NORNERIO.Standard.GIS.Controls.DevEx.Combo_EPSG
     Friend WithEvents cmdFieldRename As DevExpress.XtraEditors.SimpleButton
-    Friend WithEvents txtDatenTransferSchemaName As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents txtDatenTransferJahrBis As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents txtDatenTransferJahrVon As AK.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtDatenTransferSchemaName As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtDatenTransferJahrBis As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtDatenTransferJahrVon As NORNERIO.Standard.Controls.DevEx.EingabeText
     Friend WithEvents cmdResetDatenTransfer As DevExpress.XtraEditors.SimpleButton
 
 End Class

@@ -1,5 +1,5 @@
-Imports AK.Standard.Components
-Imports AK.Standard.BaseClasses
+Imports NORNERIO.Standard.Components
+Imports NORNERIO.Standard.BaseClasses
 
 ''' <summary>
 ''' Steuerelement zur Konfiguration der transponierten Daten-Übertragung
@@ -7,15 +7,15 @@ Imports AK.Standard.BaseClasses
 ''' <remarks></remarks>
 Public Class Service_DatenTransferTransponiert
     Private _ConnectionString As String = ""
-    Private _AttributFields As New List(Of AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)
-    Private _AttributFieldsCaptions As New Dictionary(Of AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert, String)
+    Private _AttributFields As New List(Of NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)
+    Private _AttributFieldsCaptions As New Dictionary(Of NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert, String)
     Private _DataTable As DataTable
-    Private _DataTransfer As AK.MultiBaseCS.BaseClasses.clsTransponierteOrte = Nothing
+    Private _DataTransfer As NORNERIO.MultiBaseCS.BaseClasses.clsTransponierteOrte = Nothing
 
-    Private ReadOnly Property DataTransfer As AK.MultiBaseCS.BaseClasses.clsTransponierteOrte
+    Private ReadOnly Property DataTransfer As NORNERIO.MultiBaseCS.BaseClasses.clsTransponierteOrte
         Get
             ' Created on first use with Nothing. It is used here only for GetInitFieldName.
-            If _DataTransfer Is Nothing Then _DataTransfer = New AK.MultiBaseCS.BaseClasses.clsTransponierteOrte(Nothing)
+            If _DataTransfer Is Nothing Then _DataTransfer = New NORNERIO.MultiBaseCS.BaseClasses.clsTransponierteOrte(Nothing)
             Return _DataTransfer
         End Get
     End Property
@@ -49,7 +49,7 @@ Public Class Service_DatenTransferTransponiert
     ''' </summary>
     ''' <param name="oLoadedItem"></param>
     ''' <remarks></remarks>
-    Public Sub LoadSelectedItemData(ByVal oLoadedItem As AK.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
+    Public Sub LoadSelectedItemData(ByVal oLoadedItem As NORNERIO.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
         Me.chkDoWork_DatenTransfer.Checked = oLoadedItem.DoWork_DatenTransferTransponiert
         Me.txtDatenTransferSchemaName.Value = oLoadedItem.DatenTransferTransponiert_Schema
         Me.txtDatenTransferTableName.Value = oLoadedItem.DatenTransferTransponiert_TableName
@@ -83,7 +83,7 @@ Public Class Service_DatenTransferTransponiert
     ''' </summary>
     ''' <param name="oLoadedItem"></param>
     ''' <remarks></remarks>
-    Public Sub SaveSelectedItemData(ByVal oLoadedItem As AK.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
+    Public Sub SaveSelectedItemData(ByVal oLoadedItem As NORNERIO.MultiBaseCS.BaseClasses.clsMBCSServiceItem)
         oLoadedItem.DoWork_DatenTransferTransponiert = Me.chkDoWork_DatenTransfer.Checked
         ' The Tag is saved, not the displayed text. Value holds only a summary, and Tag is "" for
         ' an unrecognised DBMS, so the item then gets an empty connection string.
@@ -160,10 +160,10 @@ Public Class Service_DatenTransferTransponiert
     End Sub
 
     Private Sub txtDatenTransferConnectionString_ButtonClick(ByVal Sender As Object) Handles txtDatenTransferConnectionString.ButtonClick
-        Dim frmCon As AK.Standard.Components.Forms.DevEx.frmConnectionString
+        Dim frmCon As NORNERIO.Standard.Components.Forms.DevEx.frmConnectionString
         Dim sConnectionString As String = ""
 
-        frmCon = New AK.Standard.Components.Forms.DevEx.frmConnectionString()
+        frmCon = New NORNERIO.Standard.Components.Forms.DevEx.frmConnectionString()
         If frmCon.ShowDialog() <> DialogResult.OK Then Return
 
         sConnectionString = frmCon.ConnectionString
@@ -183,18 +183,18 @@ Public Class Service_DatenTransferTransponiert
         _DataTable = New DataTable
         _DataTable.Columns.Add("ID_DataTransferField", Type.GetType("System.Int32"))
         _DataTable.Columns.Add("DataTransferField", Type.GetType("System.String"))
-        For Each value As AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert In [Enum].GetValues(GetType(AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+        For Each value As NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert In [Enum].GetValues(GetType(NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
             ' Only fields not yet chosen are offered.
             If _AttributFields.Contains(value) = True Then Continue For
             Dim NewRow As DataRow = _DataTable.NewRow()
             ' The ID column holds the enum's integer value. SelectedValues returns these and they
             ' are cast back to the enum below.
             NewRow("ID_DataTransferField") = CInt(value)
-            NewRow("DataTransferField") = AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(value)
+            NewRow("DataTransferField") = NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(value)
             _DataTable.Rows.Add(NewRow)
         Next
 
-        Dim oListSearch As AK.Standard.Components.Forms.DevEx.frmListSearch = New AK.Standard.Components.Forms.DevEx.frmListSearch
+        Dim oListSearch As NORNERIO.Standard.Components.Forms.DevEx.frmListSearch = New NORNERIO.Standard.Components.Forms.DevEx.frmListSearch
         With oListSearch
             .ExcludeSearchColumns.Clear()
             .ExcludeSearchColumns.Add("ID_DataTransferField")
@@ -212,15 +212,15 @@ Public Class Service_DatenTransferTransponiert
         If oListSearch.ShowDialog() <> DialogResult.OK Then Return
         For Each iIndex As Integer In oListSearch.SelectedValues
             ' Skips duplicates if a value is returned twice.
-            If _AttributFields.Contains(CType(iIndex, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) = True Then Continue For
-            _AttributFields.Add(CType(iIndex, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+            If _AttributFields.Contains(CType(iIndex, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) = True Then Continue For
+            _AttributFields.Add(CType(iIndex, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
         Next
         Me.RefreshList()
     End Sub
 
     Private Sub cmdFieldRename_Click(sender As Object, e As EventArgs) Handles cmdFieldRename.Click
         Dim oItem As DevExpress.XtraEditors.Controls.ImageListBoxItem = Nothing
-        Dim oFrm As AK.Standard.Components.Forms.DevEx.frmInput = New AK.Standard.Components.Forms.DevEx.frmInput
+        Dim oFrm As NORNERIO.Standard.Components.Forms.DevEx.frmInput = New NORNERIO.Standard.Components.Forms.DevEx.frmInput
         Dim Caption As String = ""
 
         ' Renaming needs exactly one selected item.
@@ -228,20 +228,20 @@ Public Class Service_DatenTransferTransponiert
         oItem = CType(Me.lstFields.SelectedItem, DevExpress.XtraEditors.Controls.ImageListBoxItem)
 
         ' A stored custom caption is preselected, otherwise the default field name.
-        If _AttributFieldsCaptions.ContainsKey(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then
-            Caption = _AttributFieldsCaptions(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+        If _AttributFieldsCaptions.ContainsKey(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then
+            Caption = _AttributFieldsCaptions(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
         Else
-            Caption = Me.DataTransfer.GetInitFieldName(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert), False)
+            Caption = Me.DataTransfer.GetInitFieldName(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert), False)
         End If
         If oItem Is Nothing Then Return
 
-        oFrm = New AK.Standard.Components.Forms.DevEx.frmInput
+        oFrm = New NORNERIO.Standard.Components.Forms.DevEx.frmInput
         With oFrm
             .Title = "MultiBaseCS Service-Konfiguration"
             .HeaderText = "Neue Feldbezeichnung"
             .Caption = "Neue Feldbezeichnung"
             .IsShowCaption = False
-            .InputType = AK.Standard.Components.Forms.DevEx.frmInput.eInputType.InpText
+            .InputType = NORNERIO.Standard.Components.Forms.DevEx.frmInput.eInputType.InpText
             .Value = Caption
         End With
 
@@ -255,19 +255,19 @@ Public Class Service_DatenTransferTransponiert
         Caption = Caption.Replace("'", "")
         Caption = Caption.Replace(";", "").Trim()
 
-        If _AttributFieldsCaptions.ContainsKey(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then _
-            _AttributFieldsCaptions.Remove(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+        If _AttributFieldsCaptions.ContainsKey(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then _
+            _AttributFieldsCaptions.Remove(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
 
         ' An empty caption is still stored as "". RefreshList shows the default field name for it.
-        _AttributFieldsCaptions.Add(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert), Caption)
-        If Caption = "" Then Caption = Me.DataTransfer.GetInitFieldName(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert), False)
+        _AttributFieldsCaptions.Add(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert), Caption)
+        If Caption = "" Then Caption = Me.DataTransfer.GetInitFieldName(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert), False)
 
         ' The list shows the description alone when the caption equals it, otherwise "Description
         ' [Caption]".
-        If Caption.Trim() <> AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)).Trim() Then
-            oItem.Value = AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) & " [" & Caption & "]"
+        If Caption.Trim() <> NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)).Trim() Then
+            oItem.Value = NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) & " [" & Caption & "]"
         Else
-            oItem.Value = AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+            oItem.Value = NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
         End If
         ' The item text is changed in place and the list is not re-sorted until the next
         ' RefreshList.
@@ -278,14 +278,14 @@ Public Class Service_DatenTransferTransponiert
         Dim oItem As DevExpress.XtraEditors.Controls.ImageListBoxItem
         Dim sFieldCaption As String = ""
         Me.lstFields.Items.Clear()
-        For Each item As AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert In _AttributFields
+        For Each item As NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert In _AttributFields
             sFieldCaption = ""
             If _AttributFieldsCaptions.ContainsKey(item) = True Then sFieldCaption = _AttributFieldsCaptions(item).Trim()
             If sFieldCaption = "" Then sFieldCaption = DataTransfer.GetInitFieldName(item, False)
-            If sFieldCaption.Trim() <> AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(item).Trim() Then
-                sFieldCaption = AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(item) & " [" & sFieldCaption & "]"
+            If sFieldCaption.Trim() <> NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(item).Trim() Then
+                sFieldCaption = NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(item) & " [" & sFieldCaption & "]"
             Else
-                sFieldCaption = AK.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(item)
+                sFieldCaption = NORNERIO.MultiBaseCS.BaseClasses.clsEnums.GetEnumDescription(item)
             End If
 
             oItem = New DevExpress.XtraEditors.Controls.ImageListBoxItem(sFieldCaption)
@@ -312,10 +312,10 @@ Public Class Service_DatenTransferTransponiert
         For iIndex As Integer = 0 To Me.lstFields.Items.Count - 1
             If Me.lstFields.SelectedIndices.Contains(iIndex) = True Then
                 oItem = CType(Me.lstFields.Items(iIndex), DevExpress.XtraEditors.Controls.ImageListBoxItem)
-                If _AttributFields.Contains(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then _AttributFields.Remove(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+                If _AttributFields.Contains(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then _AttributFields.Remove(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
                 ' Removing a field also drops its custom caption, so re-adding it starts with the
                 ' default name.
-                If _AttributFieldsCaptions.ContainsKey(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then _AttributFieldsCaptions.Remove(CType(oItem.Tag, AK.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
+                If _AttributFieldsCaptions.ContainsKey(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)) Then _AttributFieldsCaptions.Remove(CType(oItem.Tag, NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert))
             End If
         Next
 

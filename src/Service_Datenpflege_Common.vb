@@ -1,4 +1,4 @@
-Imports AK.MultiBaseCS.BaseClasses
+Imports NORNERIO.MultiBaseCS.BaseClasses
 
 Public Class Service_Datenpflege_Common
 

@@ -25,10 +25,10 @@ Partial Class Service_Geofeatures
         Me.PanelGeofeatures = New DevExpress.XtraEditors.XtraUserControl
         Me.chkDoWork_GeofeaturesOrte = New DevExpress.XtraEditors.CheckEdit
         Me.chkDoWork_GeofeaturesBeobachtungen = New DevExpress.XtraEditors.CheckEdit
-        Me.txtGeofeaturesWhereClauseOrte = New AK.Standard.Controls.DevEx.EingabeTextMemo
-        Me.cboGeofeaturesGenauigkeit = New AK.Standard.Controls.DevEx.EingabeComboListBox
-        Me.txtGeofeaturesWhereClauseBeobachtungen = New AK.Standard.Controls.DevEx.EingabeTextMemo
-        Me.cboGeofeaturesEPSG = New AK.Standard.GIS.Controls.DevEx.Combo_EPSG
+        Me.txtGeofeaturesWhereClauseOrte = New NORNERIO.Standard.Controls.DevEx.EingabeTextMemo
+        Me.cboGeofeaturesGenauigkeit = New NORNERIO.Standard.Controls.DevEx.EingabeComboListBox
+        Me.txtGeofeaturesWhereClauseBeobachtungen = New NORNERIO.Standard.Controls.DevEx.EingabeTextMemo
+        Me.cboGeofeaturesEPSG = New NORNERIO.Standard.GIS.Controls.DevEx.Combo_EPSG
         Me.cmdResetGeometry = New DevExpress.XtraEditors.SimpleButton
         Me.chkDoWork_Geofeatures = New DevExpress.XtraEditors.CheckEdit
         Me.PanelGeofeatures.SuspendLayout()
@@ -137,7 +137,7 @@ Partial Class Service_Geofeatures
         Me.cboGeofeaturesEPSG.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboGeofeaturesEPSG.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.cboGeofeaturesEPSG.EPSG = CType(4326, AK.Standard.GIS.clsCoordinateSystems.eKnownEPSGSystems)
+        Me.cboGeofeaturesEPSG.EPSG = CType(4326, NORNERIO.Standard.GIS.clsCoordinateSystems.eKnownEPSGSystems)
         Me.cboGeofeaturesEPSG.IsLabelBold = False
         Me.cboGeofeaturesEPSG.IsLabelVisible = True
         Me.cboGeofeaturesEPSG.Label = "Referenzsystem"
@@ -190,10 +190,10 @@ Partial Class Service_Geofeatures
     Friend WithEvents PanelGeofeatures As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents cmdResetGeometry As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents chkDoWork_Geofeatures As DevExpress.XtraEditors.CheckEdit
-    Friend WithEvents cboGeofeaturesEPSG As AK.Standard.GIS.Controls.DevEx.Combo_EPSG
-    Friend WithEvents txtGeofeaturesWhereClauseBeobachtungen As AK.Standard.Controls.DevEx.EingabeTextMemo
-    Friend WithEvents txtGeofeaturesWhereClauseOrte As AK.Standard.Controls.DevEx.EingabeTextMemo
-    Friend WithEvents cboGeofeaturesGenauigkeit As AK.Standard.Controls.DevEx.EingabeComboListBox
+    Friend WithEvents cboGeofeaturesEPSG As NORNERIO.Standard.GIS.Controls.DevEx.Combo_EPSG
+    Friend WithEvents txtGeofeaturesWhereClauseBeobachtungen As NORNERIO.Standard.Controls.DevEx.EingabeTextMemo
+    Friend WithEvents txtGeofeaturesWhereClauseOrte As NORNERIO.Standard.Controls.DevEx.EingabeTextMemo
+    Friend WithEvents cboGeofeaturesGenauigkeit As NORNERIO.Standard.Controls.DevEx.EingabeComboListBox
     Friend WithEvents chkDoWork_GeofeaturesOrte As DevExpress.XtraEditors.CheckEdit
     Friend WithEvents chkDoWork_GeofeaturesBeobachtungen As DevExpress.XtraEditors.CheckEdit
 End Class

@@ -5,13 +5,13 @@ Imports System
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Grid
-Imports AK.MultiBaseCS.BaseClasses
-Imports AK.Standard.BaseClasses
-Imports AK.Standard.BaseClasses.clsGlobalFunctions
-Imports AK.Standard.Components
-Imports AK.Standard.Components.Forms
-Imports AK.Standard.Controls
-Imports AK.Standard.RessourcenFiles
+Imports NORNERIO.MultiBaseCS.BaseClasses
+Imports NORNERIO.Standard.BaseClasses
+Imports NORNERIO.Standard.Components.clsGlobalFunctions
+Imports NORNERIO.Standard.Components
+Imports NORNERIO.Standard.Components.Forms
+Imports NORNERIO.Standard.Controls
+Imports NORNERIO.Standard.RessourcenFiles
 Imports System.Windows.Forms
 Imports DevExpress.XtraEditors.Controls
 

@@ -25,8 +25,8 @@ Partial Class Service_Log
         Me.PanelLog = New DevExpress.XtraEditors.XtraUserControl()
         Me.PanelSendMail = New DevExpress.XtraEditors.XtraUserControl()
         Me.chkSendMail = New DevExpress.XtraEditors.CheckEdit()
-        Me.txtSendMailSender = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.txtSendMailEMail = New AK.Standard.Controls.DevEx.EingabeText()
+        Me.txtSendMailSender = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.txtSendMailEMail = New NORNERIO.Standard.Controls.DevEx.EingabeText()
         Me.PanelProtokoll = New DevExpress.XtraEditors.XtraUserControl()
         Me.cmdSendProtokolle = New DevExpress.XtraEditors.SimpleButton()
         Me.cmdShowProtokolle = New DevExpress.XtraEditors.SimpleButton()
@@ -279,8 +279,8 @@ Partial Class Service_Log
     Friend WithEvents PanelLog As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents PanelSendMail As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents chkSendMail As DevExpress.XtraEditors.CheckEdit
-    Friend WithEvents txtSendMailSender As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents txtSendMailEMail As AK.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtSendMailSender As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtSendMailEMail As NORNERIO.Standard.Controls.DevEx.EingabeText
     Friend WithEvents PanelExplorer As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents PanelProtokoll As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents cmdSendProtokolle As DevExpress.XtraEditors.SimpleButton

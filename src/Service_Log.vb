@@ -1,6 +1,6 @@
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors
-Imports AK.MultiBaseCS.BaseClasses
+Imports NORNERIO.MultiBaseCS.BaseClasses
 
 Public Class Service_Log
 

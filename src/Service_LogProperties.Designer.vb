@@ -24,8 +24,8 @@ Partial Class Service_LogProperties
     Private Sub InitializeComponent()
         Me.PanelSendMail = New DevExpress.XtraEditors.XtraUserControl()
         Me.chkSendMail = New DevExpress.XtraEditors.CheckEdit()
-        Me.txtSendMailSender = New AK.Standard.Controls.DevEx.EingabeText()
-        Me.txtSendMailEMail = New AK.Standard.Controls.DevEx.EingabeText()
+        Me.txtSendMailSender = New NORNERIO.Standard.Controls.DevEx.EingabeText()
+        Me.txtSendMailEMail = New NORNERIO.Standard.Controls.DevEx.EingabeText()
         Me.PanelProtokoll = New DevExpress.XtraEditors.XtraUserControl()
         Me.cmdSendProtokolle = New DevExpress.XtraEditors.SimpleButton()
         Me.cmdShowProtokolle = New DevExpress.XtraEditors.SimpleButton()
@@ -258,8 +258,8 @@ Partial Class Service_LogProperties
 
     Friend WithEvents PanelSendMail As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents chkSendMail As DevExpress.XtraEditors.CheckEdit
-    Friend WithEvents txtSendMailSender As AK.Standard.Controls.DevEx.EingabeText
-    Friend WithEvents txtSendMailEMail As AK.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtSendMailSender As NORNERIO.Standard.Controls.DevEx.EingabeText
+    Friend WithEvents txtSendMailEMail As NORNERIO.Standard.Controls.DevEx.EingabeText
     Friend WithEvents PanelProtokoll As DevExpress.XtraEditors.XtraUserControl
     Friend WithEvents cmdSendProtokolle As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents cmdShowProtokolle As DevExpress.XtraEditors.SimpleButton

@@ -1,5 +1,5 @@
-Imports AK.MultiBaseCS.BaseClasses
-Imports AK.Standard.RessourcenFiles
+Imports NORNERIO.MultiBaseCS.BaseClasses
+Imports NORNERIO.Standard.RessourcenFiles
 
 Public Class Service_LogProperties
 

@@ -35,7 +35,7 @@ Public Class Service_Werbeo_Import
     ''' </summary>
     Private ReadOnly Property ID_Portal As Integer
         Get
-            If Not NORNERIO.Standard.BaseClasses.clsGlobalFunctions.IsNumber(txtPortal.Value) Then
+            If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(txtPortal.Value) Then
                 Return 0
             Else
                 Return CInt(txtPortal.Value)
@@ -44,7 +44,7 @@ Public Class Service_Werbeo_Import
     End Property
     Private ReadOnly Property ID_Survey As Integer
         Get
-            If Not NORNERIO.Standard.BaseClasses.clsGlobalFunctions.IsNumber(txtSurvey.Value) Then
+            If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(txtSurvey.Value) Then
                 Return 0
             Else
                 Return CInt(txtSurvey.Value)

@@ -696,7 +696,7 @@ Partial Public Class frmMain
 
         _ServiceItems.ProxyProperties.ProxyType = Service_ProxySettings.Modus
         _ServiceItems.ProxyProperties.Password = Service_ProxySettings.Passwort
-        If NORNERIO.Standard.BaseClasses.clsGlobalFunctions.IsNumber(Service_ProxySettings.Port) Then
+        If NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(Service_ProxySettings.Port) Then
             _ServiceItems.ProxyProperties.Port = Service_ProxySettings.Port
         Else
             _ServiceItems.ProxyProperties.Port = 0

@@ -404,7 +404,7 @@ Public Class frmMappingArtenWerbeo
         End With
 
         'Versuchen nur als ID zu Suchen....
-        If NORNERIO.Standard.BaseClasses.clsGlobalFunctions.IsNumber(strValue.Trim) Then
+        If NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(strValue.Trim) Then
             strArtname = Rest.GetTaxonName(SessionToken, ID_Portal, CInt(strValue.Trim))
             intTaxonID = CInt(strValue.Trim)
 
@@ -799,7 +799,7 @@ Public Class frmMappingArtenWerbeo
         Connection = _Application.NetObjects.Access.ConnectDataBase_ConnectionString(_ConnectionString.Trim, False)
         If Connection Is Nothing Then Return
 
-        If Not NORNERIO.Standard.BaseClasses.clsGlobalFunctions.IsNumber(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("TaxonID").Value) Then Return
+        If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("TaxonID").Value) Then Return
         intTaxonID = CInt(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("TaxonID").Value)
         strArtname = NORNERIO.Standard.Components.clsGlobalFunctions.NZ(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("Art_Werbeo").Value, "")
 
@@ -863,7 +863,7 @@ Public Class frmMappingArtenWerbeo
         If SessionToken = "" Then SessionToken = Rest.CheckLoginData(Username, Password)
 
         If SessionToken = "" Then Return
-        If Not NORNERIO.Standard.BaseClasses.clsGlobalFunctions.IsNumber(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("ID_Art").Value) Then Return
+        If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("ID_Art").Value) Then Return
 
         intID_Art = CInt(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("ID_Art").Value)
         strArt_Wissenschaftlich = CStr(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("Art_MultiBaseCS").Value)

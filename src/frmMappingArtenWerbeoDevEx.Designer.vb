@@ -26,7 +26,7 @@ Partial Class frmMappingArtenWerbeoDevEx
         Me.AccordionContentContainer1 = New DevExpress.XtraBars.Navigation.AccordionContentContainer()
         Me.DataGrid_ArtMapping = New DevExpress.XtraGrid.GridControl()
         Me.GridView = New DevExpress.XtraGrid.Views.Grid.GridView()
-        Me.FormFooter = New AK.Standard.Controls.DevEx.FormFooterDev()
+        Me.FormFooter = New NORNERIO.Standard.Controls.DevEx.FormFooterDev()
         Me.AccordionControl = New DevExpress.XtraBars.Navigation.AccordionControl()
         Me.AccordionContentContainer1.SuspendLayout()
         CType(Me.DataGrid_ArtMapping, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -141,5 +141,5 @@ Partial Class frmMappingArtenWerbeoDevEx
     Friend WithEvents AccordionControlElement As DevExpress.XtraBars.Navigation.AccordionControlElement
     Friend WithEvents DataGrid_ArtMapping As DevExpress.XtraGrid.GridControl
     Friend WithEvents GridView As DevExpress.XtraGrid.Views.Grid.GridView
-    Friend WithEvents FormFooter As AK.Standard.Controls.DevEx.FormFooterDev
+    Friend WithEvents FormFooter As NORNERIO.Standard.Controls.DevEx.FormFooterDev
 End Class

@@ -1,13 +1,13 @@
 Imports System.Text
-Imports AK.Standard.Components
-Imports AK.Standard.Components.Forms
-Imports AK.Standard.Components.Forms.DevEx
-Imports AK.Standard.DevEx
-Imports AK.Standard.Controls.DevEx
-Imports AK.Standard.BaseClasses
-Imports AK.Standard.RessourcenFiles
-Imports AK.MultiBaseCS.BaseClasses
-Imports AK.MultiBaseCS.UserControls
+Imports NORNERIO.Standard.Components
+Imports NORNERIO.Standard.Components.Forms
+Imports NORNERIO.Standard.Components.Forms.DevEx
+Imports NORNERIO.Standard.DevEx
+Imports NORNERIO.Standard.Controls.DevEx
+Imports NORNERIO.Standard.BaseClasses
+Imports NORNERIO.Standard.RessourcenFiles
+Imports NORNERIO.MultiBaseCS.BaseClasses
+Imports NORNERIO.MultiBaseCS.UserControls
 Imports DevExpress.Data
 Imports DevExpress.Utils
 Imports DevExpress.XtraBars.Navigation
@@ -325,7 +325,7 @@ Public Class frmMappingArtenWerbeoDevEx
 
                 For Each dr As DataRow In ds.Tables(0).Rows
 
-                    _Artnamen_MultiBaseCS.Add(AK.Standard.Components.clsGlobalFunctions.NZ(dr.Item("ID_Art"), 0), AK.Standard.Components.clsGlobalFunctions.NZ(dr.Item("Art_wissenschaftlich"), ""))
+                    _Artnamen_MultiBaseCS.Add(NORNERIO.Standard.Components.clsGlobalFunctions.NZ(dr.Item("ID_Art"), 0), NORNERIO.Standard.Components.clsGlobalFunctions.NZ(dr.Item("Art_wissenschaftlich"), ""))
 
                 Next
 
@@ -340,7 +340,7 @@ Public Class frmMappingArtenWerbeoDevEx
         If sb.Length > 0 Then
             ds = _Application.NetObjects.Access.GetDataSet(conn, "SELECT ID_Art AS ID_Art, Art_Deutsch AS Art_Deutsch, Art_wissenschaftlich AS Art_wissenschaftlich, Autor AS Autor FROM tblArten WHERE ID_Art IN (" & sb.ToString & ")", 30, False, Nothing, False, 0)
             For Each dr As DataRow In ds.Tables(0).Rows
-                _Artnamen_MultiBaseCS.Add(AK.Standard.Components.clsGlobalFunctions.NZ(dr.Item("ID_Art"), 0), AK.Standard.Components.clsGlobalFunctions.NZ(dr.Item("Art_wissenschaftlich"), ""))
+                _Artnamen_MultiBaseCS.Add(NORNERIO.Standard.Components.clsGlobalFunctions.NZ(dr.Item("ID_Art"), 0), NORNERIO.Standard.Components.clsGlobalFunctions.NZ(dr.Item("Art_wissenschaftlich"), ""))
             Next
             sb.Clear()
         End If
@@ -548,7 +548,7 @@ Public Class frmMappingArtenWerbeoDevEx
             suchwert = CType(dlg.Value, String)
 
             ' Aktive Taxon-ID übergeben?
-            If AK.Standard.BaseClasses.clsGlobalFunctions.IsNumber(suchwert.Trim) Then
+            If NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(suchwert.Trim) Then
 
                 ' Taxonname ermitteln
                 taxonName = Rest.GetTaxonName(SessionToken, ID_Portal, CInt(suchwert.Trim))
@@ -701,8 +701,8 @@ Public Class frmMappingArtenWerbeoDevEx
 
         For Each dr As DataRow In ds.Tables(0).Rows
 
-            mbcs_id = AK.Standard.Components.clsGlobalFunctions.NZ(dr.Item("ID_Art"), 0)
-            mbcs_artname = CType(AK.Standard.Components.clsGlobalFunctions.NZ(dr.Item("Art_Wissenschaftlich"), ""), String)
+            mbcs_id = NORNERIO.Standard.Components.clsGlobalFunctions.NZ(dr.Item("ID_Art"), 0)
+            mbcs_artname = CType(NORNERIO.Standard.Components.clsGlobalFunctions.NZ(dr.Item("Art_Wissenschaftlich"), ""), String)
 
             ' Wenn noch kein Mapping angelegt wurde wird dies jetzt gemacht
             If Not Mapping.ContainsKey(mbcs_id) Then
@@ -795,10 +795,10 @@ Public Class frmMappingArtenWerbeoDevEx
             artName_MultiBaseCS = "- keine Zuordnung -"
             ' LIKE without wildcards works as an equality test here, and single quotes in the name
             ' are doubled. NZ turns a missing match into 0, which leaves the entry unassigned.
-            artID = AK.Standard.Components.clsGlobalFunctions.NZ(_Application.NetObjects.Access.DLookup(conn, "ID_Art", "tblArten", "UPPER(Art_wissenschaftlich) LIKE '" & artname.Trim.ToUpper.Replace("'", "''") & "' OR UPPER(Art_deutsch) LIKE '" & artname.Trim.ToUpper.Replace("'", "''") & "' OR UPPER(Art_Subgenus) LIKE '" & artname.Trim.ToUpper.Replace("'", "''") & "'", 30, Nothing, False), 0)
+            artID = NORNERIO.Standard.Components.clsGlobalFunctions.NZ(_Application.NetObjects.Access.DLookup(conn, "ID_Art", "tblArten", "UPPER(Art_wissenschaftlich) LIKE '" & artname.Trim.ToUpper.Replace("'", "''") & "' OR UPPER(Art_deutsch) LIKE '" & artname.Trim.ToUpper.Replace("'", "''") & "' OR UPPER(Art_Subgenus) LIKE '" & artname.Trim.ToUpper.Replace("'", "''") & "'", 30, Nothing, False), 0)
 
             If artID > 0 Then
-                artName_MultiBaseCS = AK.Standard.Components.clsGlobalFunctions.NZ(_Application.NetObjects.Access.DLookup(conn, "Art_wissenschaftlich", "tblArten", "ID_Art=" & CStr(artID), 30, Nothing, False), 0)
+                artName_MultiBaseCS = NORNERIO.Standard.Components.clsGlobalFunctions.NZ(_Application.NetObjects.Access.DLookup(conn, "Art_wissenschaftlich", "tblArten", "ID_Art=" & CStr(artID), 30, Nothing, False), 0)
             End If
 
             ' Listeneintrag in das Mapping aktualisieren
@@ -970,10 +970,10 @@ Public Class frmMappingArtenWerbeoDevEx
         With CType(DataGrid_ArtMapping.MainView, GridView)
 
             ' Rows without a numeric TaxonID end here before anything is changed.
-            If Not AK.Standard.BaseClasses.clsGlobalFunctions.IsNumber(.GetRowCellValue(e.RowHandle, "TaxonID")) Then Exit Sub
+            If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(.GetRowCellValue(e.RowHandle, "TaxonID")) Then Exit Sub
 
             TaxonID = CType(.GetRowCellValue(e.RowHandle, "TaxonID"), Integer)
-            ArtName_Werbeo = CType(AK.Standard.Components.clsGlobalFunctions.NZ(.GetRowCellValue(e.RowHandle, "Art_Werbeo"), ""), String)
+            ArtName_Werbeo = CType(NORNERIO.Standard.Components.clsGlobalFunctions.NZ(.GetRowCellValue(e.RowHandle, "Art_Werbeo"), ""), String)
         End With
 
         If _DataTable_ArtSearchMBCS Is Nothing Then
@@ -1046,7 +1046,7 @@ Public Class frmMappingArtenWerbeoDevEx
         ' Gridview zurückgeben
         With CType(DataGrid_ArtMapping.MainView, GridView)
 
-            If Not AK.Standard.BaseClasses.clsGlobalFunctions.IsNumber(.GetRowCellValue(e.RowHandle, "ID_Art")) Then Exit Sub
+            If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(.GetRowCellValue(e.RowHandle, "ID_Art")) Then Exit Sub
 
             mbcs_id = CType(.GetRowCellValue(e.RowHandle, "ID_Art"), Integer)
             mbcs_artname = CType(.GetRowCellValue(e.RowHandle, "Art_MultiBaseCS"), String)

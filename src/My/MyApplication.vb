@@ -1,4 +1,4 @@
-Imports AK.Standard.Components
+Imports NORNERIO.Standard.Components
 Imports Microsoft.Samples
 
 Namespace My
