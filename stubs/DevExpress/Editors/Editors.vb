@@ -65,3 +65,10 @@ Namespace DevExpress.Data
         Inherits System.EventArgs
     End Class
 End Namespace
+Namespace DevExpress.Utils
+    Public Enum DefaultBoolean
+        [True]
+        [False]
+        [Default]
+    End Enum
+End Namespace

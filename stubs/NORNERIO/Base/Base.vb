@@ -1,8 +1,4 @@
 ' Replaces the vendor's own NORNERIO libraries (not available here).
-Namespace NORNERIO.Standard.Components
-    Public Class clsGlobalFunctions
-    End Class
-End Namespace
 Namespace NORNERIO.Standard.BaseClasses
     Public Class clsProxyProperties
     End Class
@@ -16,8 +12,6 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
     Public Class clsMBCSServiceItem
         Public Structure udtWerbeoTaxonMapping
         End Structure
-    End Class
-    Public Class clsREST_Werbeo
     End Class
     Public Class clsDatenTransfer
     End Class

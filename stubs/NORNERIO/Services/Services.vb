@@ -1,6 +1,5 @@
-' Replaces the vendor's own NORNERIO libraries (not available here).
-Namespace NORNERIO.MultiBaseCS.Interfaces
-    Public Class MBCSService
-        Public Event AddLogItem(ByVal LogText As String)
+' Replaces the vendor's own NORNERIO libraries (not available here): MultiBaseCS Cloud and Werbeo clients.
+Namespace NORNERIO.MultiBaseCS.BaseClasses
+    Public Class clsREST_Werbeo
     End Class
 End Namespace
