@@ -1,6 +1,7 @@
 Imports System.Windows.Forms
 Imports NORNERIO.MultiBaseCS.BaseClasses
 Imports NORNERIO.Standard.BaseClasses
+Imports NORNERIO.Standard.Components
 
 Public Class Service_Werbeo_Export
 

@@ -138,10 +138,10 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
         End Enum
 
         Public ReadOnly Property CloudTables As New List(Of clsCloudTable) From {
-            New clsCloudTable With {.TableName = "tblHerkunft", .ID_Parameter = 901},
-            New clsCloudTable With {.TableName = "tblBeobachter", .ID_Parameter = 902},
-            New clsCloudTable With {.TableName = "tblGeometrie", .ID_Parameter = 903},
-            New clsCloudTable With {.TableName = "tblDaten", .ID_Parameter = 904}}
+            New clsCloudTable With {.TableName = "tblHerkunft", .ID_Parameter = 1004},
+            New clsCloudTable With {.TableName = "tblBeobachter", .ID_Parameter = 1003},
+            New clsCloudTable With {.TableName = "tblGeometrie", .ID_Parameter = 1002},
+            New clsCloudTable With {.TableName = "tblDaten", .ID_Parameter = 1001}}
 
         Public Sub New(ByVal oApplication As clsApplication)
             MyBase.New(oApplication)
