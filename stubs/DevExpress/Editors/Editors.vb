@@ -170,11 +170,9 @@ Namespace DevExpress.XtraEditors
         Inherits ListBoxControl
     End Class
 
-    ''' <summary>Time editor (hours and minutes) on a DateTimePicker. TimeOnly/EditValue take and give the TimeOnly
-    ''' type of the caller (it is read through its text and made with its Shared Parse).</summary>
+    ''' <summary>Time editor (hours and minutes) on a DateTimePicker.</summary>
     Public Class TimeEdit
         Inherits DateTimePicker
-        Private _TimeType As Type
         Public ReadOnly Property Properties As New RepositoryItemTimeEdit
         Public Sub New()
             Format = DateTimePickerFormat.Custom
@@ -189,19 +187,12 @@ Namespace DevExpress.XtraEditors
                 TimeOnly = value
             End Set
         End Property
-        Public Property TimeOnly As Object
+        Public Property TimeOnly As TimeOnly
             Get
-                If _TimeType Is Nothing Then Return Value
-                Return _TimeType.InvokeMember("Parse", Reflection.BindingFlags.InvokeMethod Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.OptionalParamBinding, Nothing, Nothing, New Object() {Value.ToString("HH:mm", Globalization.CultureInfo.InvariantCulture)})
+                Return New TimeOnly(Value.Hour, Value.Minute, 0, 0, 0)
             End Get
-            Set(value As Object)
-                If value Is Nothing Then Return
-                If TypeOf value Is DateTime Then
-                    Me.Value = Date.Today.Add(CDate(value).TimeOfDay)
-                Else
-                    _TimeType = value.GetType
-                    Me.Value = Date.Today.Add(DateTime.Parse(value.ToString).TimeOfDay)
-                End If
+            Set(value As TimeOnly)
+                Me.Value = Date.Today.Add(DateTime.Parse(value.ToString).TimeOfDay)
             End Set
         End Property
     End Class
