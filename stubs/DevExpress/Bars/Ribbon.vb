@@ -369,7 +369,14 @@ Namespace DevExpress.XtraBars.Ribbon
     ''' <summary>One ribbon group: its buttons, the caption underneath and a separator on the right.</summary>
     Friend Class RibbonGroupView
         Inherits Panel
-        Public Caption As String = ""
+        Public Property Caption As String
+            Get
+                Return Text
+            End Get
+            Set(ByVal value As String)
+                Text = value
+            End Set
+        End Property
         Public Sub New()
             DoubleBuffered = True
         End Sub

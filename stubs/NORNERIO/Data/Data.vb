@@ -288,7 +288,15 @@ Namespace NORNERIO.Standard.Components
                     If v IsNot Nothing Then Return v.ToString
                 End Using
             Next
-            Return DefaultValue
+            ' First use: the application's identifier is created and kept, as its installer would.
+            Try
+                Using k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\melrevik GmbH\" & AppName)
+                    k.SetValue("GUID_Application", Guid.NewGuid.ToString("B").ToUpper)
+                    Return k.GetValue("GUID_Application").ToString
+                End Using
+            Catch ex As Exception
+                Return DefaultValue
+            End Try
         End Function
 
         ''' <summary>Starts a Windows service by its name ("SC start") and waits for the command.</summary>
