@@ -107,7 +107,7 @@ Public Class Service_DatenRegionen
             Return False
         End If
 
-        oShapeFile = Shapefile.OpenFile(ShapeFile)
+        oShapeFile = DotSpatial.Data.Shapefile.OpenFile(ShapeFile)
         ' Only polygon files are accepted, since regions are looked up by area.
         If oShapeFile.FeatureType <> DotSpatial.Data.FeatureType.Polygon Then
             If ShowMsg = True Then MessageBox.Show("Die angegebene Shape-Datei kann nicht verwendet werden." & vbNewLine & vbNewLine & _

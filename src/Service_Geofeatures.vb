@@ -12,6 +12,8 @@ Imports NORNERIO.Standard.Components
 Imports NORNERIO.Standard.Components.Forms
 Imports NORNERIO.Standard.Controls
 Imports NORNERIO.Standard.RessourcenFiles
+Imports NORNERIO
+Imports NORNERIO.Standard.GIS
 Imports System.Windows.Forms
 Imports DevExpress.XtraEditors.Controls
 

@@ -580,7 +580,7 @@ Public Class frmMappingArtenWerbeoDevEx
                             lstColumns = New List(Of String)
 
                             ' Inhaltsdaten laden...
-                            Dim list2 As New frmListSearch
+                            Dim list2 As New DevEx.frmListSearch
                             _DataTable_ArtSearch?.Dispose()
                             _DataTable_ArtSearch = Nothing
                             _DataTable_ArtSearch = New DataTable
@@ -950,7 +950,7 @@ Public Class frmMappingArtenWerbeoDevEx
     ''' </summary>
     Private Sub SetMappingItem_Import(e As RowCellClickEventArgs)
         Dim conn As Object = Nothing
-        Dim list As New frmListSearch
+        Dim list As New DevEx.frmListSearch
         Dim lstColumns As New List(Of String)
         Dim ID_Art As Integer = 0
         Dim TaxonID As Integer = 0
