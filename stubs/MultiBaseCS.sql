@@ -4,6 +4,8 @@
 -- Flags are integers (0/1) as the program compares them with numbers (Flag_Deleted=0, Flag_Service=1).
 -- Flag_CloudUpload = 1: row uploaded to the cloud (reset upload sets 0).
 
+DROP TABLE IF EXISTS tblArten, tblDeletedArten, tblHerkunft, tblBeobachter, tblGeometrie, tblDaten, tblDatenGeometrie, tblGeometrieGeometrie, tblDatenRegionen, tblParameter, tblWerbeoLastWork, tblTransferBeobachtungen CASCADE;
+
 CREATE TABLE tblArten (
     ID_Art integer PRIMARY KEY,
     Art_Deutsch varchar(255),
