@@ -4,9 +4,9 @@ Imports Microsoft.Win32
 
 Namespace NORNERIO.Standard.BaseClasses
 
-    ''' <summary>Proxy settings kept in Config.xml. ProxyType: 0 = Systemeinstellung, 1 = kein Proxy, 2 = manuell (URL, Port, Benutzer).</summary>
+    ''' <summary>Proxy settings kept in Config.xml. ProxyType: 0 = kein Proxy, 1 = Systemeinstellung, 2 = manuell (URL, Port, Benutzer).</summary>
     Public Class clsProxyProperties
-        Public Property ProxyType As Integer
+        Public Property ProxyType As Integer = 1
         Public Property URL As String = ""
         Public Property Port As Integer
         Public Property UserName As String = ""
@@ -51,7 +51,7 @@ Namespace NORNERIO.Standard.Components
             Dim sKey As String = "Software\melrevik GmbH\" & AppTitle & "\FormStatus\" & FormName
             Dim nLeft As Integer = CInt(_Registry.GetSetting(_CU, sKey, "Left", DefaultLeft))
             Dim nTop As Integer = CInt(_Registry.GetSetting(_CU, sKey, "Top", DefaultTop))
-            Form.Size = New Size(CInt(_Registry.GetSetting(_CU, sKey, "Width", DefaultWidth)), CInt(_Registry.GetSetting(_CU, sKey, "Height", DefaultHeight)))
+            Form.Size = New Size(Math.Max(Form.MinimumSize.Width, CInt(_Registry.GetSetting(_CU, sKey, "Width", DefaultWidth))), Math.Max(Form.MinimumSize.Height, CInt(_Registry.GetSetting(_CU, sKey, "Height", DefaultHeight))))
             If nLeft >= 0 AndAlso nTop >= 0 Then
                 Form.StartPosition = FormStartPosition.Manual
                 Form.Location = New Point(nLeft, nTop)
@@ -140,8 +140,9 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
         ''' <summary>Applies the proxy settings to all web requests of the program.</summary>
         Public Sub SetProxy(ByVal Proxy As NORNERIO.Standard.BaseClasses.clsProxyProperties)
             If Proxy Is Nothing Then Exit Sub
+            ' ProxyType as ProxySettings.Modus: 0 no proxy, 1 the system's settings, 2 manual.
             Select Case Proxy.ProxyType
-                Case 1
+                Case 0
                     Net.WebRequest.DefaultWebProxy = New Net.WebProxy()
                 Case 2
                     If Proxy.URL.Trim = "" Then Exit Sub
