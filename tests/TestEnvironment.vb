@@ -5,7 +5,9 @@ Imports MBCS_Service_Config
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Module TestEnvironment
-    Public Const PgConnection As String = "Provider=PostgreSQL;Data Source=localhost;Initial Catalog=mbcs;User ID=mbcs;Password=mbcs"
+    ''' <summary>The stand-in database (MBCS_TEST_DB names another one made from the same schema).</summary>
+    Public ReadOnly DbName As String = If(Environment.GetEnvironmentVariable("MBCS_TEST_DB"), "mbcs")
+    Public ReadOnly PgConnection As String = "Provider=PostgreSQL;Data Source=localhost;Initial Catalog=" & DbName & ";User ID=mbcs;Password=mbcs"
     Public ReadOnly Root As String = FindRoot()
     Public ScmDir As String
 
@@ -110,7 +112,7 @@ Public Module TestEnvironment
 
     ''' <summary>Loads the stand-in schema anew into the PostgreSQL database mbcs.</summary>
     Public Sub ResetDatabase()
-        Using con As New Npgsql.NpgsqlConnection("Host=localhost;Database=mbcs;Username=mbcs;Password=mbcs")
+        Using con As New Npgsql.NpgsqlConnection("Host=localhost;Database=" & DbName & ";Username=mbcs;Password=mbcs")
             con.Open()
             Using cmd As New Npgsql.NpgsqlCommand(File.ReadAllText(Path.Combine(Root, "stubs", "MultiBaseCS.sql")), con)
                 cmd.ExecuteNonQuery()
@@ -119,7 +121,7 @@ Public Module TestEnvironment
     End Sub
 
     Public Function Scalar(ByVal Sql As String) As Object
-        Using con As New Npgsql.NpgsqlConnection("Host=localhost;Database=mbcs;Username=mbcs;Password=mbcs")
+        Using con As New Npgsql.NpgsqlConnection("Host=localhost;Database=" & DbName & ";Username=mbcs;Password=mbcs")
             con.Open()
             Using cmd As New Npgsql.NpgsqlCommand(Sql, con)
                 Return cmd.ExecuteScalar()
