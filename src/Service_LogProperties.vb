@@ -126,7 +126,7 @@ Public Class Service_LogProperties
 
         ' Explorer is started only if the folder exists by this point.
         If IO.Directory.Exists(strPathProtokolle) Then
-            Process.Start("explorer.exe", strPathProtokolle)
+            Process.Start("explorer.exe", """" & strPathProtokolle & """")
         End If
     End Sub
 

@@ -2239,6 +2239,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub Timer_Tick(sender As Object, e As EventArgs) Handles Timer.Tick
         Application.DoEvents()
+        UpdateServiceStatus()
     End Sub
 
 End Class

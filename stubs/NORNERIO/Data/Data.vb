@@ -301,7 +301,7 @@ Namespace NORNERIO.Standard.Components
 
         ''' <summary>Starts a Windows service by its name ("SC start") and waits for the command.</summary>
         Public Shared Sub StartService(ByVal ServiceName As String)
-            Dim psi As New ProcessStartInfo("cmd.exe", "/C SC start """ & ServiceName & """") With {.UseShellExecute = False, .CreateNoWindow = True}
+            Dim psi As New ProcessStartInfo("cmd.exe", "/C SC start """ & ServiceName & """") With {.UseShellExecute = True, .CreateNoWindow = True}
             Using p = Process.Start(psi)
                 p.WaitForExit(30000)
             End Using
