@@ -508,6 +508,7 @@ Partial Public Class frmMain
         If grdViewDataBase.GetSelectedRows.Count > 0 Then
             SelectedGUIDItem = grdViewDataBase.GetRowCellValue(grdViewDataBase.FocusedRowHandle, "GUID")
         End If
+        If SelectItem IsNot Nothing Then SelectedGUIDItem = SelectItem.GUID_Item
 
         _ListItems.Clear()
 
@@ -575,7 +576,7 @@ Partial Public Class frmMain
 
         grdViewDataBase.RefreshData()
 
-        If PreserveSelection AndAlso NORNERIO.Standard.Components.clsGlobalFunctions.GUID_Empty(SelectedGUIDItem) = False Then
+        If (PreserveSelection OrElse SelectItem IsNot Nothing) AndAlso NORNERIO.Standard.Components.clsGlobalFunctions.GUID_Empty(SelectedGUIDItem) = False Then
 
             Dim RowHandle As Integer
 
