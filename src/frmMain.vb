@@ -2065,7 +2065,7 @@ Partial Public Class frmMain
 
 
     End Sub
-    Private Sub Service_Bearbeitung_CheckConnection()
+    Private Sub Service_Bearbeitung_CheckConnection() Handles Service_Bearbeitung.CheckConnection
         Dim oAccess As New NORNERIO.Standard.Components.clsAccess
 
         Dim db As Object

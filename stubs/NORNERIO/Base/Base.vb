@@ -131,7 +131,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
 
     Public Class clsNetObjects
         Public ReadOnly Property Registry As New NORNERIO.Standard.BaseClasses.clsRegistry
-        Public ReadOnly Property Access As New NORNERIO.Standard.Components.clsAccess
+        Public ReadOnly Property Access As New NORNERIO.Standard.Components.clsAccess With {.ReturnsNothingOnError = True}
         Public ReadOnly Property RessourcenFiles As New NORNERIO.Standard.RessourcenFiles.clsRessourcen
         Public ReadOnly Property Functions As New clsFunctions
     End Class

@@ -240,7 +240,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
 
         ''' <summary>Opens the database (up to MaxTryConnectDataBase tries) into Application.Database.OLEDBConnection.</summary>
         Public Function ConnectDataBase(ByRef strError As String) As Boolean
-            Dim oAccess As NORNERIO.Standard.Components.clsAccess = Application.NetObjects.Access
+            Dim oAccess As New NORNERIO.Standard.Components.clsAccess
             For i As Integer = 1 To Math.Max(1, MaxTryConnectDataBase)
                 Try
                     Dim oConnection As Object = oAccess.ConnectDataBase_ConnectionString(ConnectionString, False)

@@ -86,13 +86,13 @@ Namespace NORNERIO.Standard.Controls.DevEx
             End Set
         End Property
 
+        ''' <summary>The text can't be typed; the button stays usable (the picker fields are read-only text with a button).</summary>
         Public Overridable Property IsReadOnly As Boolean
             Get
                 Return txt.ReadOnly
             End Get
             Set(value As Boolean)
                 txt.ReadOnly = value
-                btn.Enabled = Not value
             End Set
         End Property
 

@@ -83,7 +83,10 @@ Namespace NORNERIO.Standard.Components
     ''' <summary>Database access on an open connection (NpgsqlConnection or SqlConnection) made from an OLE DB connection string.</summary>
     Public Class clsAccess
 
-        ''' <summary>Makes and opens the connection. On failure: with ShowErrors a message box tells why and Nothing is returned, else the error is thrown.</summary>
+        ''' <summary>True for the application's shared instance (NetObjects.Access): its callers test the connection for Nothing, while callers of their own New clsAccess catch the error.</summary>
+        Friend ReturnsNothingOnError As Boolean
+
+        ''' <summary>Makes and opens the connection. On failure: with ShowErrors a message box tells why; Nothing is returned (shared instance, or ShowErrors), else the error is thrown.</summary>
         Public Function ConnectDataBase_ConnectionString(ByVal ConnectionString As String, Optional ByVal ShowErrors As Boolean = True) As Object
             Dim udl As New clsUDLData
             Dim con As DbConnection
@@ -112,6 +115,7 @@ Namespace NORNERIO.Standard.Components
                 con.Open()
                 Return con
             Catch ex As Exception
+                If Not ShowErrors AndAlso ReturnsNothingOnError Then Return Nothing
                 If Not ShowErrors Then Throw New Exception("Die Verbindung zur Datenbank konnte nicht hergestellt werden.", ex)
                 MessageBox.Show("Die Verbindung zur Datenbank konnte nicht hergestellt werden." & vbNewLine & vbNewLine & ex.Message, "Datenbank", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return Nothing
