@@ -156,7 +156,7 @@ Namespace DevExpress.XtraBars.Ribbon
         Private Const cTabHeight As Integer = 26
         Private Const cPageHeight As Integer = 96
         Private Const cCaptionHeight As Integer = 18
-        Private ReadOnly _PageHost As New Panel With {.Dock = DockStyle.Bottom, .Height = cPageHeight}
+        Private ReadOnly _PageHost As New Panel With {.Dock = DockStyle.Bottom, .Height = cPageHeight + SystemInformation.HorizontalScrollBarHeight, .AutoScroll = True}
         Private ReadOnly _Manager As New RibbonBarManager
         Private ReadOnly _ToolTip As New ToolTip
         Private ReadOnly _Menu As New ContextMenuStrip
@@ -199,9 +199,9 @@ Namespace DevExpress.XtraBars.Ribbon
             Rebuild()
         End Sub
 
-        ''' <summary>The ribbon keeps its own height.</summary>
+        ''' <summary>The ribbon keeps its own height; the groups scroll sideways when the window is narrower than they are.</summary>
         Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
-            MyBase.SetBoundsCore(x, y, width, cTabHeight + cPageHeight, specified)
+            MyBase.SetBoundsCore(x, y, width, cTabHeight + _PageHost.Height, specified)
         End Sub
 
         ''' <summary>Runs the click of the enabled, visible item with this shortcut.</summary>
