@@ -2171,7 +2171,7 @@ Partial Public Class frmMain
     End Sub
 
 #Region ".Events.Service_Werbeo_Export"
-    Public Sub Service_Werbeo_Export_MappingChanged()
+    Public Sub Service_Werbeo_Export_MappingChanged() Handles Service_Werbeo_Export.MappingChanged, Service_Werbeo_Import.MappingChanged
         'Daten speichern
         SaveData(False)
     End Sub

@@ -252,7 +252,7 @@ Public Class frmMappingArtenWerbeoDevEx
     ''' </summary>
     Private Sub RefreshDesign()
 
-        If IsForExport = True Then
+        If IsForExport = False Then
             ' Sichtbares Menü gemäß Formulareigenschaften setzen
             Dim button As AccordionContextButton
             button = AccordionControlElement.ContextButtons.FirstOrDefault(Function(btn As ContextItem) btn.Id = MenuConstants.AddTaxon)

@@ -81,6 +81,7 @@ Public Module TestEnvironment
         Dim oQueue As New Queue(Of Action(Of Form))(Handlers)
         Dim oTimer As New Timer With {.Interval = 150}
         AddHandler oTimer.Tick, Sub()
+                                    oSeen.RemoveWhere(Function(x) Not x.Visible) ' a dialog shown again is answered again
                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                         If f.Modal AndAlso f.Visible AndAlso oSeen.Add(f) Then
                                             oTexts.Add(DialogText(f))
