@@ -58,7 +58,11 @@ CREATE TABLE tblGeometrie (
     GUID_Geometrie uuid PRIMARY KEY,
     Name varchar(255) NOT NULL,
     Flag_Service integer NOT NULL DEFAULT 0,
-    Flag_CloudUpload integer NOT NULL DEFAULT 0
+    Flag_CloudUpload integer NOT NULL DEFAULT 0,
+    -- attribute fields of a place (clsEnums.eDataTransferFieldTransponiert; counts and years come from tblDaten)
+    ID_Geometrie serial UNIQUE,
+    Gebiet varchar(255), Gemeinde varchar(255), Landkreis varchar(255), Bundesland varchar(100), TK25 varchar(10),
+    Flaeche double precision, Hoehe integer, Bemerkung varchar(1000)
 );
 INSERT INTO tblGeometrie VALUES
     ('8b3c4d50-0000-4000-8000-000000000001', 'Stadtpark', 1, 1),
@@ -74,7 +78,12 @@ CREATE TABLE tblDaten (
     Datum date,
     Anzahl integer,
     Flag_Service integer NOT NULL DEFAULT 0,
-    Flag_CloudUpload integer NOT NULL DEFAULT 0
+    Flag_CloudUpload integer NOT NULL DEFAULT 0,
+    -- attribute fields of an observation (clsEnums.eDataTransferField; art, observer, origin and place come from the tables referred to)
+    ID_Daten serial UNIQUE,
+    Einheit varchar(50), Geschlecht varchar(50), Alter varchar(50), Verhalten varchar(100), Status varchar(100),
+    Bemerkung varchar(1000), Genauigkeit integer, Rechtswert double precision, Hochwert double precision,
+    Erstellt timestamp DEFAULT now(), Geaendert timestamp
 );
 INSERT INTO tblDaten VALUES
     ('9c4d5e60-0000-4000-8000-000000000001', 101, '8b3c4d50-0000-4000-8000-000000000001', '7a2b3c40-0000-4000-8000-000000000001', '6f1c2a10-0000-4000-8000-000000000001', '2024-04-12', 2, 1, 1),

@@ -5,7 +5,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
 
     Public Class clsEnums
 
-        ''' <summary>Attribute fields of a MultiBaseCS observation (tblDaten) for the data transfer.</summary>
+        ''' <summary>Attribute fields of a MultiBaseCS observation for the data transfer: the columns of tblDaten and of the tables it refers to (Jahr from Datum).</summary>
         Public Enum eDataTransferField
             <Description("Beobachtungs-ID")> ID_Daten = 1
             <Description("Beobachtungs-GUID")> GUID_Daten = 2
@@ -30,7 +30,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
             <Description("Geändert am")> Geaendert = 21
         End Enum
 
-        ''' <summary>Attribute fields of a MultiBaseCS place (tblGeometrie) for the transposed transfer.</summary>
+        ''' <summary>Attribute fields of a MultiBaseCS place for the transposed transfer: the columns of tblGeometrie (Name as Bezeichnung), counts and years from tblDaten.</summary>
         Public Enum eDataTransferFieldTransponiert
             <Description("Orts-ID")> ID_Geometrie = 1
             <Description("Orts-GUID")> GUID_Geometrie = 2
