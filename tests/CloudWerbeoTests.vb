@@ -77,6 +77,37 @@ Friend Module T6Steps
         Dim b = Context(e, n)
         GetType(ContextItem).GetMethod("PerformClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, Nothing)
     End Sub
+    ''' <summary>Answers the date picker with this day.</summary>
+    Function PickDate(d As Date) As Action(Of Form)
+        Return Sub(f)
+                   CType(f, NORNERIO.Standard.Components.Forms.frmDatePicker).Datum = d
+                   f.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    ''' <summary>Types into a list's search box and clicks OK (the first row left is taken).</summary>
+    Function Choose(sSearch As String) As Action(Of Form)
+        Return Sub(f)
+                   AllControls(f).OfType(Of TextBox).First().Text = sSearch
+                   ClickButton(f, "&OK")
+               End Sub
+    End Function
+
+    ''' <summary>Double-clicks a row of the form's grid (the grid raises RowCellClick with two clicks).</summary>
+    Sub DoubleClickRow(f As Form, nRow As Integer)
+        Dim g = AllControls(f).OfType(Of DataGridView).First()
+        GetType(DataGridView).GetMethod("OnCellMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellMouseEventArgs(0, nRow, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))})
+    End Sub
+
+    ''' <summary>WithDialogs from inside a dialog's handler: the open dialog is seen first there and kept open.</summary>
+    Function Inside(Action As Action, ParamArray Handlers As Action(Of Form)()) As List(Of String)
+        Dim Keep As Action(Of Form) = Sub(f) Return
+        Return WithDialogs(Action, {Keep}.Concat(Handlers).ToArray()).Skip(1).ToList()
+    End Function
+
+    Function MappingRows(d As frmMappingArtenWerbeoDevEx) As List(Of String)
+        Return Enumerable.Range(0, d.GridView.RowCount).Select(Function(r) CStr(d.GridView.GetRowCellValue(r, "TaxonID") & " " & d.GridView.GetRowCellValue(r, "Art_Werbeo") & "=" & d.GridView.GetRowCellValue(r, "ID_Art"))).ToList()
+    End Function
 End Module
 
 Public Class CloudWerbeoTests
@@ -238,6 +269,117 @@ Public Class CloudWerbeoTests
             ' MappingChanged saved the configuration.
             Dim oItem = File.ReadAllText(ConfigFile())
             Assert.Contains("Bufo bufo", oItem)
+        Finally
+            CloseMain(oForm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CloudWarnsOfOldVersionAndChecksWebThroughProxy()
+        Dim oForm = MainWithDatabase()
+        Dim sData = Path.Combine(Path.GetTempPath(), "cloud-" & Guid.NewGuid.ToString("N") & ".xml")
+        File.WriteAllText(sData, File.ReadAllText(Environment.GetEnvironmentVariable("MBCS_CLOUD_DATA")).Replace("MinVersion=""0.0.0""", "MinVersion=""1.0.1"""))
+        Environment.SetEnvironmentVariable("MBCS_CLOUD_DATA", sData)
+        Try
+            With oForm.Service_ProxySettings : .Modus = 2 : .Adresse = "proxy.example.org" : .Port = "3128" : End With
+            Save(oForm)
+            Section(oForm, Cloud)
+            Dim Go = Function() WithDialogs(Sub() oForm.Service_Cloud.cmdCloudEditUserData.PerformClick(), Login("Tester#125", "geheim"), Answer(DialogResult.OK))
+            Dim oTexts = Go()
+            Assert.Contains(oTexts, Function(s) s.Contains("Ihre MultiBaseCS Version ist veraltet."))
+            ' CloudCheck handed the proxy over: web requests now go through it.
+            Assert.Equal("http://proxy.example.org:3128/", Net.WebRequest.DefaultWebProxy.GetProxy(New Uri("http://cloud.example.org/")).ToString)
+            ' Service unreachable: the web check skips the version query and the login reports it; without the check the query fails.
+            File.Delete(sData)
+            oForm.Service_Bearbeitung.chkWebConnectionCheck.Checked = True
+            oTexts = Go()
+            Assert.Contains(oTexts, Function(s) s.Contains("Fehlercode: -3"))
+            oForm.Service_Bearbeitung.chkWebConnectionCheck.Checked = False
+            oTexts = Go()
+            Assert.Contains(oTexts, Function(s) s.Contains("nicht erreichbar") AndAlso Not s.Contains("Fehlercode"))
+        Finally
+            CloseMain(oForm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportKeepsHerkunftAndDates()
+        Dim oForm = MainWithDatabase()
+        Try
+            Section(oForm, Import)
+            Dim i = oForm.Service_Werbeo_Import
+            Dim nRows As Integer
+            WithDialogs(Sub() ClickButton(i.txtHerkunft), Sub(f)
+                                                             nRows = AllControls(f).OfType(Of DataGridView).First().Rows.Count
+                                                             Choose("Kartierung")(f)
+                                                         End Sub)
+            Assert.Equal(3, nRows) ' the deleted origin is not offered
+            Assert.Equal("Kartierung 2020", i.txtHerkunft.Value)
+            WithDialogs(Sub() ClickButton(i.txtDatumStart), PickDate(#3/1/2024#))
+            WithDialogs(Sub() ClickButton(i.txtDatumEnde), PickDate(#10/31/2024#))
+            Save(oForm)
+            oForm = Reopen(oForm)
+            Section(oForm, Import)
+            i = oForm.Service_Werbeo_Import
+            Assert.Equal({"Kartierung 2020", "01.03.2024", "31.10.2024"}, {i.txtHerkunft.Value, i.txtDatumStart.Value, i.txtDatumEnde.Value})
+        Finally
+            CloseMain(oForm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MappingImportAddsTaxaMatchesChoosesAndRemoves()
+        Dim oForm = MainWithDatabase()
+        Try
+            Dim p = OpenWerbeo(oForm, Import, 202)
+            Dim oRows As List(Of String) = Nothing, oPicked As List(Of String) = Nothing, oTexts As List(Of String) = Nothing
+            ' The handler runs inside the timer's tick: the dialogs it opens need their own timer (Inside).
+            WithDialogs(Sub() p.PerformClick(),
+                        Sub(f)
+                            Dim d = CType(f, frmMappingArtenWerbeoDevEx)
+                            Dim e = d.AccordionControlElement
+                            Inside(Sub() ClickContext(e, 2), Input("bufo"))         ' one hit: taken
+                            oTexts = Inside(Sub() ClickContext(e, 2), Input("io"), Choose("Inachis")) ' several: chosen from a list
+                            ClickContext(e, 3)                                          ' matching with frmProgress
+                            oRows = MappingRows(d)
+                            Dim n = oRows.IndexOf("2005 Inachis io=0")
+                            Inside(Sub() DoubleClickRow(f, n), Choose("Kohlmeise"))
+                            d.GridView.ClearSelection() : d.GridView.SelectRow(oRows.IndexOf("2001 Bufo bufo=105"))
+                            Inside(Sub() ClickContext(e, 4), Answer(DialogResult.OK)) ' removing asks first
+                            oPicked = MappingRows(d)
+                            f.DialogResult = DialogResult.OK
+                        End Sub)
+            Assert.Equal({"2001 Bufo bufo=105", "2005 Inachis io=0"}, oRows.OrderBy(Function(s) s))
+            Assert.Contains("Taxon auswählen", oTexts(1))
+            Assert.Equal({"2005 Inachis io=101"}, oPicked)
+            ' MappingChanged saved the configuration.
+            Dim sXml = File.ReadAllText(ConfigFile())
+            Assert.Contains("Inachis io", sXml) : Assert.Contains("Parus major", sXml) : Assert.DoesNotContain("Bufo bufo", sXml)
+        Finally
+            CloseMain(oForm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MappingExportChoosesTaxonInSearchDialog()
+        Dim oForm = MainWithDatabase()
+        Try
+            Dim p = OpenWerbeo(oForm, Export, 201)
+            Dim oRows As List(Of String) = Nothing
+            WithDialogs(Sub() p.PerformClick(),
+                        Sub(f)
+                            Dim d = CType(f, frmMappingArtenWerbeoDevEx)
+                            ClickContext(d.AccordionControlElement, 1)
+                            Dim n = MappingRows(d).FindIndex(Function(s) s.EndsWith("=103"))
+                            Inside(Sub() DoubleClickRow(f, n), Sub(s)
+                                                                   AllControls(s).OfType(Of TextBox).First().Text = "Rana"
+                                                                   ClickButton(s, "Suchen") : ClickButton(s, "OK")
+                                                               End Sub)
+                            oRows = MappingRows(d)
+                            f.DialogResult = DialogResult.OK
+                        End Sub)
+            Assert.Contains("2002 Rana temporaria=103", oRows)
+            Assert.Contains("Rana temporaria", File.ReadAllText(ConfigFile()))
         Finally
             CloseMain(oForm)
         End Try
