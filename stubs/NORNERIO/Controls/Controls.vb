@@ -21,6 +21,23 @@ Namespace NORNERIO.Standard.Controls.DevEx
         Private _Border As Object
         Private _IsLabelBold As Boolean
 
+        Public Property AccessibleNameLabel As String
+            Get
+                Return lbl.AccessibleName
+            End Get
+            Set(value As String)
+                lbl.AccessibleName = value
+            End Set
+        End Property
+        Public Property AccessibleDescriptionLabel As String
+            Get
+                Return lbl.AccessibleDescription
+            End Get
+            Set(value As String)
+                lbl.AccessibleDescription = value
+            End Set
+        End Property
+
         Public Sub New()
             Controls.Add(txt) : Controls.Add(btn) : Controls.Add(lbl)
             Height = 21
@@ -142,22 +159,6 @@ Namespace NORNERIO.Standard.Controls.DevEx
     Public Class EingabeText
         Inherits EingabeDev
 
-        Public Property AccessibleNameLabel As String
-            Get
-                Return lbl.AccessibleName
-            End Get
-            Set(value As String)
-                lbl.AccessibleName = value
-            End Set
-        End Property
-        Public Property AccessibleDescriptionLabel As String
-            Get
-                Return lbl.AccessibleDescription
-            End Get
-            Set(value As String)
-                lbl.AccessibleDescription = value
-            End Set
-        End Property
         Public Property AccessibleNameTextBox As String
             Get
                 Return txt.AccessibleName
@@ -270,22 +271,6 @@ Namespace NORNERIO.Standard.Controls.DevEx
             End Set
         End Property
 
-        Public Property AccessibleNameLabel As String
-            Get
-                Return lbl.AccessibleName
-            End Get
-            Set(value As String)
-                lbl.AccessibleName = value
-            End Set
-        End Property
-        Public Property AccessibleDescriptionLabel As String
-            Get
-                Return lbl.AccessibleDescription
-            End Get
-            Set(value As String)
-                lbl.AccessibleDescription = value
-            End Set
-        End Property
         Public Property AccessibleNameComboBox As String
             Get
                 Return cbo.AccessibleName
