@@ -140,7 +140,8 @@ Public Class ServiceTests
         NewDataFolder()
         ResetDatabase()
         Dim oItems As New clsMBCSServiceItems
-        For i As Integer = 1 To 3
+        ' Enough databases that the run outlasts several ticks of the test's timer.
+        For i As Integer = 1 To 20
             Dim oItem As New clsMBCSServiceItem With {.DoWork = True, .DoWork_Datenpflege = True}
             oItem.FromConnectionString(PgConnection)
             oItems.ServiceItems.Add(oItem)
@@ -164,8 +165,8 @@ Public Class ServiceTests
             oTimer.Start()
             ClickRibbon(oForm, "Service testen")
             Dim oFull = oRuns.Last()
-            Assert.Equal(3, oFull.Where(Function(l) l.Contains("Verbindung zur Datenbank hergestellt")).Count)
-            Assert.Equal(3, oFull.Where(Function(l) l.Contains("Schritt: Datenpflege")).Count)
+            Assert.Equal(20, oFull.Where(Function(l) l.Contains("Verbindung zur Datenbank hergestellt")).Count)
+            Assert.Equal(20, oFull.Where(Function(l) l.Contains("Schritt: Datenpflege")).Count)
             Assert.EndsWith("Bearbeitung beendet", oFull.Last())
             Assert.Empty(Application.OpenForms.OfType(Of NORNERIO.Standard.Components.Forms.frmShowLogsSimple))
             ' Closing the window during the run cancels it; the window closes when the run has ended.
@@ -176,7 +177,7 @@ Public Class ServiceTests
             Dim oCancelled = oRuns.Last()
             Assert.True(oRuns.Count >= 2)
             Assert.Contains(oCancelled, Function(l) l.EndsWith("Bearbeitung abgebrochen"))
-            Assert.True(oCancelled.Where(Function(l) l.Contains("Datenbank: ")).Count < 3)
+            Assert.True(oCancelled.Where(Function(l) l.Contains("Datenbank: ")).Count < 20)
             Assert.Empty(Application.OpenForms.OfType(Of NORNERIO.Standard.Components.Forms.frmShowLogsSimple))
         Finally
             CloseMain(oForm)

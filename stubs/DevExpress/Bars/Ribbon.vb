@@ -14,10 +14,10 @@ Namespace DevExpress.XtraBars.Ribbon
         Inherits System.Windows.Forms.Form
         Private _Ribbon As RibbonControl
         Private _StatusBar As RibbonStatusBar
-        Private ReadOnly _IconOptions As FormIconOptions
+        Private ReadOnly _IconOptions As DevExpress.XtraEditors.FormIconOptions
 
         Public Sub New()
-            _IconOptions = New FormIconOptions(Me)
+            _IconOptions = New DevExpress.XtraEditors.FormIconOptions(Me)
         End Sub
 
         Public Property Ribbon As RibbonControl
@@ -38,7 +38,7 @@ Namespace DevExpress.XtraBars.Ribbon
                 If value IsNot Nothing Then value.Dock = DockStyle.Bottom
             End Set
         End Property
-        Public ReadOnly Property IconOptions As FormIconOptions
+        Public ReadOnly Property IconOptions As DevExpress.XtraEditors.FormIconOptions
             Get
                 Return _IconOptions
             End Get
@@ -53,21 +53,6 @@ Namespace DevExpress.XtraBars.Ribbon
             UserLookAndFeel.ApplyDefault(Me)
             MyBase.OnLoad(e)
         End Sub
-
-        Public Class FormIconOptions
-            Private ReadOnly _Form As Form
-            Friend Sub New(ByVal oForm As Form)
-                _Form = oForm
-            End Sub
-            Public Property Icon As Icon
-                Get
-                    Return _Form.Icon
-                End Get
-                Set(ByVal value As Icon)
-                    _Form.Icon = value
-                End Set
-            End Property
-        End Class
     End Class
 
     Public Class RibbonBarManager

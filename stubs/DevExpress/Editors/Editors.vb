@@ -40,23 +40,14 @@ Namespace DevExpress.XtraEditors
         End Property
     End Class
 
-    ''' <summary>Skin settings of a control; Assign takes over those of another (e.g. the default look and feel).</summary>
-    Public Class ControlLookAndFeel
-        Public Property UseDefaultLookAndFeel As Boolean = True
-        Public Property Source As Object
-        Public Sub Assign(ByVal oSource As Object)
-            Source = oSource
-            UseDefaultLookAndFeel = False
-        End Sub
-    End Class
-
     Public Class PanelControl
         Inherits Panel
         Implements ISupportInitialize
         Private _BorderStyle As BorderStyles = BorderStyles.Default
-        Public ReadOnly Property LookAndFeel As New ControlLookAndFeel
+        Public ReadOnly Property LookAndFeel As DevExpress.LookAndFeel.UserLookAndFeel
         Public Sub New()
             MyBase.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+            _LookAndFeel = New DevExpress.LookAndFeel.UserLookAndFeel(Me)
         End Sub
         Public Shadows Property BorderStyle As BorderStyles
             Get
@@ -299,10 +290,9 @@ Namespace DevExpress.XtraEditors.Controls
         Combo
     End Enum
 
+    ''' <summary>A button of an editor; the time editor shows its own spin buttons instead.</summary>
     Public Class EditorButton
-        Public Property Kind As ButtonPredefines
         Public Sub New(ByVal oKind As ButtonPredefines)
-            Kind = oKind
         End Sub
     End Class
 

@@ -193,7 +193,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     Next
                     If Columns.Count = 0 Then
                         For Each oProperty As PropertyDescriptor In ListBindingHelper.GetListItemProperties(_Source)
-                            Columns.AddVisible(oProperty.Name, oProperty.Name)
+                            Columns.Add(New GridColumn With {.FieldName = oProperty.Name, .Caption = oProperty.Name})
                         Next
                     End If
                 End If

@@ -29,7 +29,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
             Try
                 ServiceItems.Clear()
                 If Not IO.File.Exists(FileName) Then Return False
-                clsXmlConfig.ReadObject(XDocument.Load(FileName).Root, Me)
+                clsXmlConfig.ReadObject(XDocument.Load(FileName, LoadOptions.PreserveWhitespace).Root, Me)
                 Return True
             Catch ex As Exception
                 RaiseEvent AddErrorLog(ex.Message, "NORNERIO.MultiBaseCS.BaseClasses", "clsMBCSServiceItems", "ReadDataFromXML", Err.Number, 0, FileName)
@@ -40,7 +40,10 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
         ''' <summary>Writes the list (one element per item, one child per property) and the global settings.</summary>
         Public Function SaveDataToXML(ByVal FileName As String) As Boolean
             Try
-                Call New XDocument(clsXmlConfig.WriteValue("MBCS_Service", Me, GetType(clsMBCSServiceItems))).Save(FileName)
+                ' Line breaks in values (Benutzer-SQL, filters) are written as entities, so they read back unchanged.
+                Using oWriter As Xml.XmlWriter = Xml.XmlWriter.Create(FileName, New Xml.XmlWriterSettings With {.Indent = True, .NewLineHandling = Xml.NewLineHandling.Entitize})
+                    Call New XDocument(clsXmlConfig.WriteValue("MBCS_Service", Me, GetType(clsMBCSServiceItems))).Save(oWriter)
+                End Using
                 Return True
             Catch ex As Exception
                 RaiseEvent AddErrorLog(ex.Message, "NORNERIO.MultiBaseCS.BaseClasses", "clsMBCSServiceItems", "SaveDataToXML", Err.Number, 0, FileName)
@@ -110,8 +113,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
         Public Property Geofeatures_WhereClause_Beobachtungen As String = ""
         Public Property Geofeatures_WhereClause_Orte As String = ""
         Public Property Geofeatures_EPSG As Integer = 4326
-        ''' <summary>1 = keine Koordinaten, 2 = letzte gültige Koordinate, 3 = alle Koordinaten (values of clsRefSystemCoords.eGenauigkeitModus).</summary>
-        Public Property Geofeatures_GenauigkeitModus_Beobachtungen As Integer = 1
+        Public Property Geofeatures_GenauigkeitModus_Beobachtungen As NORNERIO.Standard.GIS.clsRefSystemCoords.eGenauigkeitModus = NORNERIO.Standard.GIS.clsRefSystemCoords.eGenauigkeitModus.KeineKoordinaten
         Public Property Geofeatures_DoWork_Beobachtungen As Boolean
         Public Property Geofeatures_DoWork_Orte As Boolean
 
@@ -248,7 +250,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
                     Application.Database.OLEDBConnection = oConnection
                     Return True
                 Catch ex As Exception
-                    strError = ex.Message
+                    strError = ex.GetBaseException.Message
                 End Try
             Next
             Return False

@@ -70,9 +70,13 @@ Namespace NORNERIO.Standard.RessourcenFiles
         Public Function GetImageGray(ByVal Icon As eIcons16) As Image
             Return MakeImage(16, CInt(Icon), True)
         End Function
-        ''' <summary>A blank square with a frame; its tint tells the icons apart, gray for the disabled look.</summary>
+        Private Shared ReadOnly _Images As New Dictionary(Of String, Image)
+        ''' <summary>A blank square with a frame; its tint tells the icons apart, gray for the disabled look. Each is made once.</summary>
         Private Shared Function MakeImage(ByVal Size As Integer, ByVal Number As Integer, ByVal Gray As Boolean) As Image
+            Dim sKey As String = Size & "/" & Number & "/" & Gray
+            If _Images.ContainsKey(sKey) Then Return _Images(sKey)
             Dim oBitmap As New Bitmap(Size, Size)
+            _Images(sKey) = oBitmap
             Dim oColor As Color = If(Gray, Color.Gray, Color.FromArgb(255, (Number * 67) Mod 200, (Number * 113) Mod 200, 160))
             Using g As Graphics = Graphics.FromImage(oBitmap)
                 g.Clear(Color.Transparent)

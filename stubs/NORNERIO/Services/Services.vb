@@ -163,9 +163,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
             End Get
             Set(value As String)
                 _Account_Password = value
-                ' Late-bound so this file does not depend on the order the stub parts are filled in.
-                Dim oFunctions As Object = New NORNERIO.Standard.Components.clsGlobalFunctions
-                Password = CStr(oFunctions.Decrypt(value))
+                Password = NORNERIO.Standard.Components.clsGlobalFunctions.Decrypt(value)
             End Set
         End Property
 
