@@ -207,36 +207,27 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
             ConnectionString = sConnectionString.Trim
         End Sub
 
-        Private Function Part(ByVal Key As String) As String
-            Dim oBuilder As New Data.Common.DbConnectionStringBuilder
-            Dim oValue As Object = Nothing
-            oBuilder.ConnectionString = ConnectionString
-            If oBuilder.TryGetValue(Key, oValue) Then Return CStr(oValue).Trim
-            Return ""
+        Private Function Parts() As NORNERIO.Standard.Components.clsUDLData
+            Parts = New NORNERIO.Standard.Components.clsUDLData
+            Parts.FromConnectionString(ConnectionString)
         End Function
 
         ''' <summary>Database and server, e.g. "mbcs (localhost)".</summary>
         Public ReadOnly Property DisplayText As String
             Get
-                If Part("Data Source") = "" Then Return Part("Initial Catalog")
-                Return Part("Initial Catalog") & " (" & Part("Data Source") & ")"
+                Dim oParts = Parts()
+                If oParts.DataSource.Trim = "" Then Return oParts.InitialCatalog.Trim
+                Return oParts.InitialCatalog.Trim & " (" & oParts.DataSource.Trim & ")"
             End Get
         End Property
 
-        ''' <summary>The database system from the provider; a SQL Server on this machine counts as local (value of Enums.eDBMS).</summary>
+        ''' <summary>The database system from the provider; a SQL Server on this machine counts as local.</summary>
         Public ReadOnly Property DBMS As NORNERIO.Standard.BaseClasses.Enums.eDBMS
             Get
-                Dim sProvider As String = Part("Provider").ToUpper
-                Dim sServer As String = Part("Data Source").Split("\"c, ","c)(0).Trim.ToLower
-                Dim sName As String = "Unknown"
-                If sProvider.StartsWith("SQLOLEDB") OrElse sProvider.StartsWith("SQLNCLI") OrElse sProvider.StartsWith("MSOLEDBSQL") Then
-                    sName = If({"localhost", "(local)", ".", "127.0.0.1", Environment.MachineName.ToLower}.Contains(sServer), "MsSQLLocal", "MsSQLServer")
-                ElseIf sProvider.Contains("POSTGRES") OrElse sProvider.StartsWith("PGNP") Then
-                    sName = "PostgreSQL"
-                ElseIf sProvider.StartsWith("ORA") OrElse sProvider.StartsWith("MSDAORA") Then
-                    sName = "Oracle"
-                End If
-                Return [Enum].Parse(GetType(NORNERIO.Standard.BaseClasses.Enums.eDBMS), sName)
+                Dim oParts = Parts()
+                Dim sServer As String = oParts.DataSource.Split("\"c, ","c)(0).Trim.ToLower
+                If oParts.DBMS = NORNERIO.Standard.BaseClasses.Enums.eDBMS.MsSQLServer AndAlso {"localhost", "(local)", ".", "127.0.0.1", Environment.MachineName.ToLower}.Contains(sServer) Then Return NORNERIO.Standard.BaseClasses.Enums.eDBMS.MsSQLLocal
+                Return oParts.DBMS
             End Get
         End Property
 

@@ -44,23 +44,6 @@ Namespace NORNERIO.Standard.Components
             IntegratedSecurity = (s = "SSPI" OrElse s = "TRUE" OrElse s = "YES")
         End Sub
 
-        ''' <summary>The OLE DB form of the parts.</summary>
-        Public ReadOnly Property ConnectionString As String
-            Get
-                Dim b As New DbConnectionStringBuilder
-                b("Provider") = Provider
-                b("Data Source") = DataSource
-                If InitialCatalog <> "" Then b("Initial Catalog") = InitialCatalog
-                If IntegratedSecurity Then
-                    b("Integrated Security") = "SSPI"
-                Else
-                    b("User ID") = UserID
-                    b("Password") = Password
-                End If
-                Return b.ConnectionString
-            End Get
-        End Property
-
         ''' <summary>The database system the provider names.</summary>
         Public ReadOnly Property DBMS As eDBMS
             Get
