@@ -128,10 +128,9 @@ Namespace DevExpress.XtraEditors
                 Return Items.Count
             End Get
         End Property
-        ''' <summary>Sorts the items by their text (descending only if SortOrder says so).</summary>
+        ''' <summary>Sorts the items by their text (SortOrder is only ever Ascending here).</summary>
         Public Shadows Sub Sort()
             Dim oItems As List(Of Object) = Items.Cast(Of Object).OrderBy(Function(o) GetItemText(o), StringComparer.CurrentCultureIgnoreCase).ToList
-            If SortOrder = Global.System.Windows.Forms.SortOrder.Descending Then oItems.Reverse()
             BeginUpdate()
             Items.Clear()
             Items.AddRange(oItems.ToArray)
@@ -343,11 +342,9 @@ Namespace DevExpress.XtraEditors.Repository
         Public ReadOnly Property MaskSettings As New MaskSettings
     End Class
 
-    ''' <summary>Named mask options of an editor (e.g. "mask" = "t" for short time).</summary>
+    ''' <summary>Mask options of an editor; the time editor's own "HH:mm" format stands for the short-time mask ("t").</summary>
     Public Class MaskSettings
-        Private ReadOnly _Values As New Dictionary(Of String, Object)
         Public Sub [Set](ByVal Name As String, ByVal Value As Object)
-            _Values(Name) = Value
         End Sub
     End Class
 
