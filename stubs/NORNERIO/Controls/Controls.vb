@@ -16,7 +16,8 @@ Namespace NORNERIO.Standard.Controls.DevEx
 
         Protected ReadOnly lbl As New Label With {.Dock = DockStyle.Left, .Width = 100, .TextAlign = ContentAlignment.MiddleLeft, .AutoEllipsis = True}
         Protected ReadOnly txt As New TextBox With {.Dock = DockStyle.Fill}
-        Protected ReadOnly btn As New Button With {.Dock = DockStyle.Right, .Width = 32, .Text = "...", .Visible = False}
+        ' Mono draws a button's text only when a line of its font fits the button less 8 px: the line is 21 px high, so the "..." takes a small font.
+        Protected ReadOnly btn As New Button With {.Dock = DockStyle.Right, .Width = 32, .Text = "...", .Visible = False, .Font = New Font(SystemFonts.DefaultFont.FontFamily, 7)}
         Private _Type As eType = eType.Text
         Private _Border As Object
         Private _IsLabelBold As Boolean

@@ -190,6 +190,15 @@ Namespace NORNERIO.Standard.Components.Forms
             StartPosition = FormStartPosition.Manual
             FormBorderStyle = FormBorderStyle.FixedToolWindow
             Text = "Datum auswählen"
+            ' Mono's calendar cells are Font.Height high and it draws no day name or number whose line is taller (as with DejaVu Sans):
+            ' the calendar takes the next pixel size whose lines fit, before the dialog is sized from it.
+            Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                Dim Pixels As Single = cal.Font.SizeInPoints * g.DpiY / 72
+                Do While g.MeasureString("0", cal.Font, PointF.Empty, StringFormat.GenericTypographic).Height > cal.Font.Height AndAlso Pixels < 40
+                    Pixels = CSng(Math.Floor(Pixels) + 1)
+                    cal.Font = New Font(cal.Font.FontFamily, Pixels, GraphicsUnit.Pixel)
+                Loop
+            End Using
             cal.Dock = DockStyle.Top
             Controls.Add(cal)
             ClientSize = New Size(cal.Size.Width + 20, cal.Size.Height + 60)

@@ -121,7 +121,7 @@ Namespace NORNERIO.MultiBaseCS.UserControls
         Public Property TaxonID As Integer
 
         Public Sub New()
-            Dim pnlTop As New Panel With {.Dock = DockStyle.Top, .Height = 26, .Padding = New Padding(4)}
+            Dim pnlTop As New Panel With {.Dock = DockStyle.Top, .Height = 32, .Padding = New Padding(4)}
             Dim pnlBottom As New Panel With {.Dock = DockStyle.Bottom, .Height = 32, .Padding = New Padding(4)}
             pnlTop.Controls.AddRange({txtSuchwert, cmdSuchen})
             pnlBottom.Controls.AddRange({cmdOK, cmdCancel})
