@@ -123,7 +123,7 @@ Public Class Service_Bearbeitung
         txtBeschreibung.Value = oLoadedItem.Beschreibung
         txtTimeout.Value = CStr(oLoadedItem.DataBase_Timeout)
 
-        Dim oToolTip As New ToolTip()
+        Static oToolTip As New ToolTip()
         oToolTip.SetToolTip(txtBeschreibung,
                             "Geben Sie optional eine Beschreibung für Ihre Konfiguration an."
        )

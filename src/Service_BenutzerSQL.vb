@@ -40,6 +40,7 @@ Public Class Service_BenutzerSQL
             ' time.
             If Not Me.lstSQL.Items.Contains(oFrmInput.Value.Trim) Then Me.lstSQL.Items.Add(oFrmInput.Value.Trim)
         End If
+        oFrmInput.Dispose()
     End Sub
     Private Sub cmdDeleteSQL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUserSQLRemove.Click
         ' With nothing selected, no question is asked. Any answer other than Yes keeps every

@@ -252,7 +252,7 @@ Public Class Service_Cloud
                         .ShowIndexColumn = False
                         .VisibleColumns.Clear()
                         .VisibleColumns.Add("Bezeichnung")
-                        .MultiSelect = True
+                        .MultiSelect = False
 
                     End With
                     ' If the user cancels or the id is 0 or less, the name is left without "#".

@@ -34,8 +34,9 @@ Public Class Service_DatenTransfer
         cboDatenTransferEPSG.EPSG = 4326
         txtDatenTransferSchemaName.IsReadOnly = True
 
-        _AttributFields.Clear()
-        _AttributFieldsCaptions.Clear()
+        ' New lists: the old ones may be the loaded item's own, which must keep its fields.
+        _AttributFields = New List(Of clsEnums.eDataTransferField)
+        _AttributFieldsCaptions = New Dictionary(Of clsEnums.eDataTransferField, String)
         RefreshList()
 
     End Sub
@@ -321,6 +322,7 @@ Public Class Service_DatenTransfer
         ' The name is concatenated into the DROP statement, so only letters, digits, underscores
         ' and dots are accepted. An empty string also matches this pattern.
         If Not Regex.IsMatch(sSchema & txtDatenTransferTableName.Value.Trim, "^[\w\.]*$") Then
+            oAccess.CloseConnection(oConnection)
             UseWaitCursor = False
             Cursor = Cursors.Default
             MessageBox.Show("Ungültiger Tabellen- oder Schemaname.",
@@ -333,6 +335,7 @@ Public Class Service_DatenTransfer
         If oAccess.ExistTable(oConnection, sSchema & txtDatenTransferTableName.Value.Trim, Nothing, False) Then
             oAccess.Execute(oConnection, "DROP TABLE " & sSchema & txtDatenTransferTableName.Value.Trim, 0, Nothing, True)
         End If
+        oAccess.CloseConnection(oConnection)
 
 
         UseWaitCursor = False

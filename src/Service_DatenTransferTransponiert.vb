@@ -39,8 +39,9 @@ Public Class Service_DatenTransferTransponiert
         Me.cboDatenTransferEPSG.EPSG = 4326
         ' The schema field stays read-only until a PostgreSQL connection is set.
         Me.txtDatenTransferSchemaName.IsReadOnly = True
-        Me._AttributFields.Clear()
-        Me._AttributFieldsCaptions.Clear()
+        ' New lists: the old ones may be the loaded item's own, which must keep its fields.
+        Me._AttributFields = New List(Of NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert)
+        Me._AttributFieldsCaptions = New Dictionary(Of NORNERIO.MultiBaseCS.BaseClasses.clsEnums.eDataTransferFieldTransponiert, String)
         Me.RefreshList()
     End Sub
 
@@ -220,7 +221,7 @@ Public Class Service_DatenTransferTransponiert
 
     Private Sub cmdFieldRename_Click(sender As Object, e As EventArgs) Handles cmdFieldRename.Click
         Dim oItem As DevExpress.XtraEditors.Controls.ImageListBoxItem = Nothing
-        Dim oFrm As NORNERIO.Standard.Components.Forms.DevEx.frmInput = New NORNERIO.Standard.Components.Forms.DevEx.frmInput
+        Dim oFrm As NORNERIO.Standard.Components.Forms.DevEx.frmInput = Nothing
         Dim Caption As String = ""
 
         ' Renaming needs exactly one selected item.
@@ -245,8 +246,9 @@ Public Class Service_DatenTransferTransponiert
             .Value = Caption
         End With
 
-        If oFrm.ShowDialog <> DialogResult.OK Then Return
+        If oFrm.ShowDialog <> DialogResult.OK Then oFrm.Dispose() : Return
         Caption = CStr(oFrm.Value)
+        oFrm.Dispose()
 
         ' A space or colon becomes an underscore, and quotes and semicolons are removed, e.g.
         ' "Mess Wert: 1" becomes "Mess_Wert__1".
@@ -363,6 +365,7 @@ Public Class Service_DatenTransferTransponiert
         ' The schema and table name are concatenated into the DROP TABLE statement, so they are
         ' checked against the allowed characters first.
         If Not IsSafeTableName(SchemaName & Me.txtDatenTransferTableName.Value.Trim()) Then
+            myAccess.CloseConnection(moConnection)
             Me.UseWaitCursor = False
             Me.Cursor = Cursors.Default
             MessageBox.Show("Der Tabellenname ist ungültig.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -373,6 +376,7 @@ Public Class Service_DatenTransferTransponiert
         If myAccess.ExistTable(moConnection, SchemaName & Me.txtDatenTransferTableName.Value.Trim(), Nothing, False) = True Then
             myAccess.Execute(moConnection, "DROP TABLE " & SchemaName & Me.txtDatenTransferTableName.Value.Trim(), 0, Nothing, True)
         End If
+        myAccess.CloseConnection(moConnection)
         'Cursor-Form-Status zurücksetzen
         Me.UseWaitCursor = False
         Me.Cursor = Cursors.Default

@@ -148,6 +148,7 @@ Public Class Service_Geofeatures
         If objAccess.ExistTable(oConn, "tblGeometrieGeometrie", Nothing, False) = True Then
             objAccess.DeleteRows(oConn, "tblGeometrieGeometrie", "EPSG=" & CType(cboGeofeaturesEPSG.EPSG, Integer), 1000, 0, Nothing, Nothing, False, True, False)
         End If
+        objAccess.CloseConnection(oConn)
 
         Me.UseWaitCursor = False
         Cursor = Cursors.Default

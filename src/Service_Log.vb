@@ -81,7 +81,7 @@ Public Class Service_Log
 
             End If
 
-            Dim sFolder As String = "C:\Users\Public\melrevik GmbH\MBCS_Service\Protokolle"
+            Dim sFolder As String = GetProtokolleFolderName()
             Dim objShello As Microsoft.WindowsAPICodePack.Shell.ShellObject = Microsoft.WindowsAPICodePack.Shell.ShellObject.FromParsingName(sFolder)
 
             With _Explorer

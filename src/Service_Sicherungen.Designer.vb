@@ -166,7 +166,7 @@ Partial Class Service_Sicherungen
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtBackupPath.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.txtBackupPath.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
-        Me.txtBackupPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.SaveFileDialog
+        Me.txtBackupPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowserDialog
         Me.txtBackupPath.FileDialog_FileFilter = "Alle Dateien|*.*"
         Me.txtBackupPath.FileDialog_FilterIndex = 1
         Me.txtBackupPath.FileDialog_FolderBrowserDescription = "Bitte wählen Sie einen Pfad für die Datenbank-Sicherungen aus."

@@ -5,14 +5,14 @@ Public Class Service_Sicherungen
 
     ''' <summary>
     ''' Must run before ClearData or LoadSelectedItemData, because those select list entries by key.
-    ''' It also switches txtBackupCopyPath from the designer's folder browser to a save-file dialog.
+    ''' Both directory fields choose their folder in a folder browser.
     ''' </summary>
     Public Sub InitControl()
-        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Einträge
-        txtBackupPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.SaveFileDialog
+        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Verzeichnisse
+        txtBackupPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowserDialog
 
-        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Einträge
-        txtBackupCopyPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.SaveFileDialog
+        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Verzeichnisse
+        txtBackupCopyPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowserDialog
 
         'Für das Feld - letzte Sicherungen
         With cboBackupFiles

@@ -46,7 +46,8 @@ Public Class Service_Werbeo_Export
     ''' </summary>
     Public Sub ClearData()
         _ConnectionString = ""
-        _Mapping.Clear()
+        ' A new dictionary: the old one may be the loaded item's own mapping, which must stay.
+        _Mapping = New Dictionary(Of Integer, clsMBCSServiceItem.udtWerbeoTaxonMapping)
 
         chkDoWork.Checked = False
         chkUseNoRealObservers.Checked = True
@@ -76,7 +77,7 @@ Public Class Service_Werbeo_Export
 
         Try
             ' The portal is restored before the project for the same reason; if either call
-            ' throws, the error is swallowed and the lists keep "- keine Auswahl -".
+            ' throws, the error is swallowed and the stored portal and project stay chosen.
             RefreshPortals(oLoadedItem.Werbeo_Export_ID_Portal)
             RefreshSurveys(oLoadedItem.Werbeo_Export_ID_Survey)
         Catch ex As Exception
@@ -101,17 +102,18 @@ Public Class Service_Werbeo_Export
         If txtPassword.Value.Trim = "" Then Exit Sub
 
         Try
-            ' Before every list fetch the login is checked again; an empty answer or an exception
-            ' counts as a failed login and leaves only the placeholder entry.
+            ' Before every list fetch the login is checked again; an empty answer leaves only the
+            ' placeholder entry. If the portal can't be reached, the project chosen so far stays.
             strInfo = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
             If strInfo = "" Then
                 Exit Sub
             End If
+            SurveyList = Rest.GetSurveys(txtPortal.Value)
         Catch ex As Exception
+            txtSurvey.Value = ID_Survey_Selected
             Exit Sub
         End Try
 
-        SurveyList = Rest.GetSurveys(txtPortal.Value)
         If SurveyList.Count = 0 Then Exit Sub
 
         For Each oItem In SurveyList
@@ -152,11 +154,13 @@ Public Class Service_Werbeo_Export
             If strInfo = "" Then
                 Exit Sub
             End If
+            PortalList = Rest.GetPortals()
         Catch ex As Exception
+            ' The portal can't be reached: the portal chosen so far stays, so a save keeps it.
+            txtPortal.Value = ID_Portal_Selected
             Exit Sub
         End Try
 
-        PortalList = Rest.GetPortals()
         If PortalList.Count = 0 Then Exit Sub
 
 
@@ -319,7 +323,7 @@ Public Class Service_Werbeo_Export
             txtSurvey.Value = 0
 
         Else
-            RefreshSurveys(ID_Portal)
+            RefreshSurveys(ID_Survey)
         End If
 
     End Sub
@@ -357,6 +361,7 @@ Public Class Service_Werbeo_Export
         ' Setting the last work date to 1 Jan 1900 for this portal, project and user makes the
         ' next run export all data again.
         oFunctions.SetWerbeoLastWorkDate(oConnection, Nothing, True, ID_Portal, ID_Survey, txtUsername.Value.Trim, New Date(1900, 1, 1))
+        _Application.NetObjects.Access.CloseConnection(oConnection)
 
     End Sub
 End Class

@@ -79,7 +79,8 @@ Public Class Service_Werbeo_Import
     ''' </summary>
     Public Sub ClearData()
         _ConnectionString = ""
-        _Mapping.Clear()
+        ' A new dictionary: the old one may be the loaded item's own mapping, which must stay.
+        _Mapping = New Dictionary(Of Integer, clsMBCSServiceItem.udtWerbeoTaxonMapping)
         _GUID_Herkunft = ""
 
         chkDoWork.Checked = False
@@ -127,7 +128,7 @@ Public Class Service_Werbeo_Import
 
         ' Portals must be filled before surveys, because RefreshSurveys reads ID_Portal from
         ' txtPortal. Login or network errors are swallowed so an item always loads. In that case
-        ' both lists stay at "- keine Auswahl -".
+        ' the stored portal and survey stay chosen, so a save keeps them.
         Try
             RefreshPortals(oLoadedItem.Werbeo_Import_ID_Portal)
             RefreshSurveys(oLoadedItem.Werbeo_Import_ID_Survey)
@@ -137,7 +138,8 @@ Public Class Service_Werbeo_Import
     End Sub
     ''' <summary>
     ''' The list is reset to the single "- keine Auswahl -" entry (0) first, so every early exit
-    ''' leaves survey 0 selected. The login is checked again against the portal on every call.
+    ''' but an unreachable portal leaves survey 0 selected. The login is checked again against the
+    ''' portal on every call.
     ''' </summary>
     Private Sub RefreshSurveys(ID_Survey_Selected As Integer)
         Dim Username As String
@@ -154,11 +156,13 @@ Public Class Service_Werbeo_Import
         Try
             Username = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
             If Username = "" Then Exit Sub
+            lstSurveys = Rest.GetSurveys(CInt(txtPortal.Value))
         Catch ex As Exception
+            ' The portal can't be reached: the survey chosen so far stays, so a save keeps it.
+            txtSurvey.Value = ID_Survey_Selected
             Exit Sub
         End Try
 
-        lstSurveys = Rest.GetSurveys(CInt(txtPortal.Value))
         If lstSurveys.Count = 0 Then Exit Sub
 
         For Each oSurvey In lstSurveys
@@ -196,11 +200,13 @@ Public Class Service_Werbeo_Import
         Try
             Username = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
             If Username = "" Then Exit Sub
+            lstPortals = Rest.GetPortals()
         Catch ex As Exception
+            ' The portal can't be reached: the portal chosen so far stays, so a save keeps it.
+            txtPortal.Value = ID_Portal_Selected
             Exit Sub
         End Try
 
-        lstPortals = Rest.GetPortals()
         If lstPortals.Count = 0 Then Exit Sub
 
         For Each oPortal In lstPortals
@@ -408,7 +414,7 @@ Public Class Service_Werbeo_Import
             txtSurvey.AddItem(0, "- keine Auswahl -")
             txtSurvey.Value = 0
         Else
-            RefreshSurveys(ID_Portal)
+            RefreshSurveys(ID_Survey)
         End If
     End Sub
     ''' <summary>
@@ -439,5 +445,6 @@ Public Class Service_Werbeo_Import
         End If
         Functions = New clsFunctions
         Functions.SetWerbeoLastWorkDate(con, Nothing, False, ID_Portal, ID_Survey, txtUsername.Value.Trim, New DateTime(1900, 1, 1))
+        _Application.NetObjects.Access.CloseConnection(con)
     End Sub
 End Class

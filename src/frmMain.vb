@@ -125,7 +125,7 @@ Partial Public Class frmMain
             End If
             If strResult.Trim() <> "" Then
                 If Directory.Exists(strResult + "\melrevik GmbH\MBCS_Service") Then
-                    Return strResult + "\melrevik GmbH\MBCS_Service"
+                    Return strResult + "\melrevik GmbH"
                 End If
             End If
             If Directory.Exists(Environment.ExpandEnvironmentVariables("%PUBLIC%").ToString()) Then
@@ -1423,7 +1423,7 @@ Partial Public Class frmMain
                     If oItem.Cloud_UserName.Trim() <> "" AndAlso oItem.Cloud_Password.Trim() <> "" AndAlso oItem.DoWork_Cloud Then
                         StrBody.Append("<h3>MultiBaseCS Cloud</h3>")
 
-                        oCloud = New clsCloudSync(_LoadedItem.Application)
+                        oCloud = New clsCloudSync(oItem.Application)
 
                         With oCloud
                             .IsCheckWebConnection = Service_Bearbeitung.chkWebConnectionCheck.Checked
@@ -1510,6 +1510,10 @@ Partial Public Class frmMain
         Catch ex As Exception
             Throw New Exception("Die Service-Protokolle konnten nicht gesendet werden." & vbNewLine & "(Fehlercode: -99)", ex)
         Finally
+            ' The message holds the zip open until it is disposed; an error while zipping leaves the zip open.
+            myMessage?.Dispose()
+            mySmtpClient?.Dispose()
+            objZip?.Close()
             Cursor.Current = Cursors.Default
         End Try
     End Sub
@@ -1673,7 +1677,7 @@ Partial Public Class frmMain
         End If
 
         If Not blnCanAddItems Then
-            MessageBox.Show("Es konnten keine lokalen MultiBaseCS-Datenbanken gefunden werden.", My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+            MessageBox.Show("Es konnten keine lokalen MultiBaseCS-Datenbanken gefunden werden.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
 
@@ -1998,6 +2002,7 @@ Partial Public Class frmMain
 
         If grdViewDataBase.GetSelectedRows.Count = 0 Then
             ClearData()
+            _LoadedItem = Nothing
             RefreshButtons()
             Exit Sub
         Else
@@ -2005,6 +2010,7 @@ Partial Public Class frmMain
             oItem = GetServiceItemFromGUID_Item(GUID_Item)
             If oItem Is Nothing Then
                 ClearData()
+                _LoadedItem = Nothing
                 RefreshButtons()
             Else
                 _LoadedItem = oItem

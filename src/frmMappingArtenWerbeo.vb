@@ -199,7 +199,7 @@ Public Class frmMappingArtenWerbeo
         ' The cache is cleared only after a connection exists. With an empty connection string or
         ' a failed connect, the names from the previous call stay in place.
         _Artnamen_MultiBaseCS.Clear()
-        If Mapping.Count = 0 Then Return
+        If Mapping.Count = 0 Then _Application.NetObjects.Access.CloseConnection(Connection, True) : Return
 
         For intPos = 0 To Mapping.Count - 1
             ' These IDs have no species name to look up. RefreshList and RefreshMapping_Export
@@ -213,9 +213,9 @@ Public Class frmMappingArtenWerbeo
             strIDs.Append(Mapping.Keys(intPos))
 
             ' IDs are sent in IN lists of about 5000 characters to keep each SQL statement
-            ' bounded. A batch is also sent at the last index. For example, five-digit IDs take
-            ' six characters each including the comma, so a batch is sent after 834 IDs (6 × 834 −
-            ' 1 = 5003).
+            ' bounded. A batch is also sent at the last index, and after the loop for IDs left when
+            ' the last key is skipped. For example, five-digit IDs take six characters each
+            ' including the comma, so a batch is sent after 834 IDs (6 × 834 − 1 = 5003).
             If strIDs.Length > 5000 OrElse intPos = Mapping.Count - 1 Then
                 ds = _Application.NetObjects.Access.GetDataSet(Connection,
                                                                "SELECT ID_Art AS ID_Art, " &
@@ -232,6 +232,13 @@ Public Class frmMappingArtenWerbeo
                 strIDs.Clear()
             End If
         Next
+
+        If strIDs.Length > 0 Then
+            ds = _Application.NetObjects.Access.GetDataSet(Connection, "SELECT ID_Art AS ID_Art, Art_Deutsch AS Art_Deutsch, Art_wissenschaftlich AS Art_wissenschaftlich, Autor AS Autor FROM tblArten WHERE ID_Art IN (" & strIDs.ToString & ")", 30, False, Nothing, False, 0)
+            For Each drTemp As DataRow In ds.Tables(0).Rows
+                _Artnamen_MultiBaseCS.Add(NORNERIO.Standard.Components.clsGlobalFunctions.NZ(drTemp("ID_Art"), 0), NORNERIO.Standard.Components.clsGlobalFunctions.NZ(drTemp("Art_wissenschaftlich"), ""))
+            Next
+        End If
 
         ds?.Dispose()
         ds = Nothing
@@ -518,6 +525,7 @@ Public Class frmMappingArtenWerbeo
                 MsgBox("Die Arten konnten nicht ermittelt werden." & vbNewLine & vbNewLine & ex.Message,
                        MsgBoxStyle.Exclamation,
                        My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(Connection, True)
                 Exit Sub
             End Try
 
@@ -525,6 +533,7 @@ Public Class frmMappingArtenWerbeo
                 MsgBox("Die Arten konnten nicht ermittelt werden.",
                        MsgBoxStyle.Exclamation,
                        My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(Connection, True)
                 Exit Sub
             End If
 
@@ -537,6 +546,7 @@ Public Class frmMappingArtenWerbeo
                 MsgBox("Die Arten konnten nicht ermittelt werden." & vbNewLine & vbNewLine & ex.Message,
                        MsgBoxStyle.Exclamation,
                        My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(Connection, True)
                 Exit Sub
             End Try
 
@@ -545,6 +555,7 @@ Public Class frmMappingArtenWerbeo
                        "Bitte prüfen Sie Ihren Filter.",
                        MsgBoxStyle.Exclamation,
                        My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(Connection, True)
                 Exit Sub
             End If
         End If
@@ -562,6 +573,7 @@ Public Class frmMappingArtenWerbeo
                                                                          .ID_Art = intID_Art})
             End If
         Next
+        _Application.NetObjects.Access.CloseConnection(Connection, True)
 
     End Sub
 
@@ -655,6 +667,7 @@ Public Class frmMappingArtenWerbeo
 
         frmProgress?.CloseProgress()
         frmProgress?.Dispose()
+        _Application.NetObjects.Access.CloseConnection(Connection, True)
 
         Return True
     End Function
@@ -799,7 +812,7 @@ Public Class frmMappingArtenWerbeo
         Connection = _Application.NetObjects.Access.ConnectDataBase_ConnectionString(_ConnectionString.Trim, False)
         If Connection Is Nothing Then Return
 
-        If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("TaxonID").Value) Then Return
+        If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("TaxonID").Value) Then _Application.NetObjects.Access.CloseConnection(Connection, True) : Return
         intTaxonID = CInt(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("TaxonID").Value)
         strArtname = NORNERIO.Standard.Components.clsGlobalFunctions.NZ(DataGrid_ArtMapping.Rows(e.RowIndex).Cells("Art_Werbeo").Value, "")
 
@@ -831,9 +844,9 @@ Public Class frmMappingArtenWerbeo
             .VisibleColumns = lstColumnsVisible
             .MultiSelect = False
 
-            If .ShowDialog <> DialogResult.OK Then Exit Sub
+            If .ShowDialog <> DialogResult.OK Then _Application.NetObjects.Access.CloseConnection(Connection, True) : Exit Sub
 
-            If .SelectedValue Is Nothing Then Exit Sub
+            If .SelectedValue Is Nothing Then _Application.NetObjects.Access.CloseConnection(Connection, True) : Exit Sub
             intID_Art = CInt(.SelectedValue)
 
             strArt_Wissenschaftlich = CStr(_Application.NetObjects.Access.DLookup(Connection, "Art_Wissenschaftlich", "tblArten", "ID_Art=" & intID_Art, 30, Nothing, False))
@@ -923,6 +936,8 @@ Public Class frmMappingArtenWerbeo
 
         _Artnamen_MultiBaseCS?.Clear()
         _Artnamen_MultiBaseCS = Nothing
+
+        MyBase.Dispose()
     End Sub
 
     Private Sub FormFooter_CancelButtonClick() Handles FormFooter.CancelButtonClick

@@ -147,12 +147,13 @@ Public Class frmMappingArtenWerbeoDevEx
         AccordionControlElement.Appearance.Hovered.ForeColor = AccordionControlElement.Appearance.Normal.ForeColor
         AccordionControlElement.Appearance.Hovered.BorderColor = AccordionControlElement.Appearance.Normal.BorderColor
 
-        ' Every button starts hidden; RefreshDesign then sets the mode-dependent ones.
-        _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.ClearItems, 393, eIcons16.DeleteList, eIcons32.VistaCleanDoc, "Löscht alle Einträge aus der Mapping-Liste.", "Mapping-Liste leeren", Keys.None, "", ContextItemVisibility.Hidden, True, AddressOf Menu_Clicked)
-        _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.RemoveItems, 393, eIcons16.DeleteListItems, eIcons32.VistaDocDelete, "Löscht die markierten Einträge aus der Mapping-Liste.", "Einträge löschen", Keys.None, "", ContextItemVisibility.Hidden, True, AddressOf Menu_Clicked)
+        ' Clearing, removing and checking are always shown; the two add buttons start hidden and
+        ' RefreshDesign shows the one of the current mode.
+        _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.ClearItems, 393, eIcons16.DeleteList, eIcons32.VistaCleanDoc, "Löscht alle Einträge aus der Mapping-Liste.", "Mapping-Liste leeren", Keys.None, "", ContextItemVisibility.Visible, True, AddressOf Menu_Clicked)
+        _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.RemoveItems, 393, eIcons16.DeleteListItems, eIcons32.VistaDocDelete, "Löscht die markierten Einträge aus der Mapping-Liste.", "Einträge löschen", Keys.None, "", ContextItemVisibility.Visible, True, AddressOf Menu_Clicked)
         _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.AddArten, 393, eIcons16.List_Add, eIcons32.DownloadCD2, "Fügt alle fehlenden Arten der Mapping-Liste hinzu.", "Fehlende Arten für den Export hinzufügen", Keys.None, "", ContextItemVisibility.Hidden, True, AddressOf Menu_Clicked)
         _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.AddTaxon, 393, eIcons16.List_Add, eIcons32.DownloadCD2, "Fügt ein Taxon der Mapping-Liste hinzu.", "Taxon hinzufügen", Keys.None, "", ContextItemVisibility.Hidden, True, AddressOf Menu_Clicked)
-        _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.Refresh, 393, eIcons16.Arrow_Refresh, eIcons32.VerifyKey, "Prüft fehlende Mapping-Einträge.", "Fehlende Mapping-Einträge prüfen", Keys.None, "", ContextItemVisibility.Hidden, True, AddressOf Menu_Clicked)
+        _Accordion.AddSmallButton(AccordionControlElement, "", MenuConstants.Refresh, 393, eIcons16.Arrow_Refresh, eIcons32.VerifyKey, "Prüft fehlende Mapping-Einträge.", "Fehlende Mapping-Einträge prüfen", Keys.None, "", ContextItemVisibility.Visible, True, AddressOf Menu_Clicked)
 
         ' Ansicht gemäß den Eigenschaften einstellen
         Call RefreshDesign()
@@ -296,7 +297,7 @@ Public Class frmMappingArtenWerbeoDevEx
         _Artnamen_MultiBaseCS.Clear()
 
         ' Ohne Mappingeinträge kann auch nichts ermittelt werden
-        If _Mapping.Count = 0 Then Exit Sub
+        If _Mapping.Count = 0 Then _Application.NetObjects.Access.CloseConnection(conn, True) : Exit Sub
 
         ' Arten-Datensatz ermitteln
         For i As Integer = 0 To _Mapping.Count - 1
@@ -673,6 +674,7 @@ Public Class frmMappingArtenWerbeoDevEx
 
             Catch ex As Exception
                 MsgBox("Die Arten konnten nicht ermittelt werden." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(conn, True)
                 Exit Sub
 
             End Try
@@ -681,6 +683,7 @@ Public Class frmMappingArtenWerbeoDevEx
             ' method.
             If ds Is Nothing Then
                 MsgBox("Die Arten konnten nicht ermittelt werden.", MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(conn, True)
                 Exit Sub
             End If
         Else
@@ -689,12 +692,14 @@ Public Class frmMappingArtenWerbeoDevEx
 
             Catch ex As Exception
                 MsgBox("Die Arten konnten nicht ermittelt werden." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(conn, True)
                 Exit Sub
 
             End Try
 
             If ds Is Nothing Then
                 MsgBox("Die Arten konnten nicht ermittelt werden." & vbNewLine & vbNewLine & "Bitte prüfen Sie Ihren Filter.", MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                _Application.NetObjects.Access.CloseConnection(conn, True)
                 Exit Sub
             End If
         End If
@@ -710,6 +715,7 @@ Public Class frmMappingArtenWerbeoDevEx
             End If
 
         Next
+        _Application.NetObjects.Access.CloseConnection(conn, True)
 
     End Sub
 
@@ -812,6 +818,8 @@ Public Class frmMappingArtenWerbeoDevEx
 
         ' Fortschrittsanzeige disposen
         msg?.Dispose()
+
+        _Application.NetObjects.Access.CloseConnection(conn, True)
 
         Return True
     End Function
@@ -970,7 +978,7 @@ Public Class frmMappingArtenWerbeoDevEx
         With CType(DataGrid_ArtMapping.MainView, GridView)
 
             ' Rows without a numeric TaxonID end here before anything is changed.
-            If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(.GetRowCellValue(e.RowHandle, "TaxonID")) Then Exit Sub
+            If Not NORNERIO.Standard.Components.clsGlobalFunctions.IsNumber(.GetRowCellValue(e.RowHandle, "TaxonID")) Then _Application.NetObjects.Access.CloseConnection(conn, True) : Exit Sub
 
             TaxonID = CType(.GetRowCellValue(e.RowHandle, "TaxonID"), Integer)
             ArtName_Werbeo = CType(NORNERIO.Standard.Components.clsGlobalFunctions.NZ(.GetRowCellValue(e.RowHandle, "Art_Werbeo"), ""), String)
@@ -998,7 +1006,7 @@ Public Class frmMappingArtenWerbeoDevEx
         If list.ShowDialog = DialogResult.OK Then
 
             ' Kein Taxon ausgewählt?
-            If list.SelectedValue Is Nothing Then Exit Sub
+            If list.SelectedValue Is Nothing Then _Application.NetObjects.Access.CloseConnection(conn, True) : Exit Sub
 
             ' Taxoninformationen ermitteln und in das Mapping übertragen
             ID_Art = CType(list.SelectedValue, Integer)
@@ -1022,6 +1030,8 @@ Public Class frmMappingArtenWerbeoDevEx
 
             ' die Darstellung des DataGrid aktualisieren
             DataGrid_ArtMapping.Invalidate()
+        Else
+            _Application.NetObjects.Access.CloseConnection(conn, True)
         End If
     End Sub
 
@@ -1091,8 +1101,8 @@ Public Class frmMappingArtenWerbeoDevEx
     End Sub
 
     ''' <summary>
-    ''' Releases the cached tables and the name dictionary but not the form itself. RefreshList must
-    ''' not run afterwards, because the dictionary is then Nothing.
+    ''' Releases the cached tables, the name dictionary and the form itself. RefreshList must not
+    ''' run afterwards, because the dictionary is then Nothing.
     ''' </summary>
     Public Overloads Sub Dispose()
         _DataTable_ArtMapping?.Dispose()
@@ -1107,6 +1117,7 @@ Public Class frmMappingArtenWerbeoDevEx
         _Artnamen_MultiBaseCS?.Clear()
         _Artnamen_MultiBaseCS = Nothing
 
+        MyBase.Dispose()
     End Sub
 
     '

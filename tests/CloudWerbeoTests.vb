@@ -105,6 +105,18 @@ Friend Module T6Steps
         Return WithDialogs(Action, {Keep}.Concat(Handlers).ToArray()).Skip(1).ToList()
     End Function
 
+    ''' <summary>How many more connections to the test database the action leaves open (idle pooled ones are closed before counting).</summary>
+    Function LeftOpen(Action As Action) As Long
+        Dim Count = Function() As Long
+                        Npgsql.NpgsqlConnection.ClearAllPools()
+                        Threading.Thread.Sleep(500)
+                        Return CLng(Scalar("SELECT COUNT(*) FROM pg_stat_activity WHERE datname = '" & DbName & "' AND pid <> pg_backend_pid()"))
+                    End Function
+        Dim n As Long = Count()
+        Action()
+        Return Count() - n
+    End Function
+
     Function MappingRows(d As frmMappingArtenWerbeoDevEx) As List(Of String)
         Return Enumerable.Range(0, d.GridView.RowCount).Select(Function(r) CStr(d.GridView.GetRowCellValue(r, "TaxonID") & " " & d.GridView.GetRowCellValue(r, "Art_Werbeo") & "=" & d.GridView.GetRowCellValue(r, "ID_Art"))).ToList()
     End Function
@@ -209,6 +221,16 @@ Public Class CloudWerbeoTests
             Assert.Equal(103, CInt(oForm.Service_Werbeo_Export.txtSurvey.Value))
             Section(oForm, Import)
             Assert.Equal(102, CInt(oForm.Service_Werbeo_Import.txtSurvey.Value))
+            ' Portal unreachable: the stored portals and surveys stay and are saved again.
+            Environment.SetEnvironmentVariable("WERBEO_DATA", Path.Combine(Path.GetTempPath(), "fehlt.xml"))
+            Section(oForm, Export)
+            Section(oForm, Import)
+            Save(oForm)
+            Dim oSaved As New NORNERIO.MultiBaseCS.BaseClasses.clsMBCSServiceItems
+            oSaved.ReadDataFromXML(ConfigFile())
+            With oSaved.ServiceItems.Single
+                Assert.Equal({1, 103, 1, 102}, {.Werbeo_Export_ID_Portal, .Werbeo_Export_ID_Survey, .Werbeo_Import_ID_Portal, .Werbeo_Import_ID_Survey})
+            End With
         Finally
             CloseMain(oForm)
         End Try
@@ -251,18 +273,20 @@ Public Class CloudWerbeoTests
         Try
             Dim p = OpenWerbeo(oForm, Export, 201)
             Dim oRows As New List(Of String)
+            Dim nLeftOpen As Long = -1
             WithDialogs(Sub() p.PerformClick(),
                         Sub(f)
                             Dim d = CType(f, frmMappingArtenWerbeoDevEx)
                             Dim e = d.AccordionControlElement
-                            Assert.Equal({ContextItemVisibility.Visible, ContextItemVisibility.Hidden}, {Context(e, 1).Visibility, Context(e, 2).Visibility})
-                            ClickContext(e, 1)
+                            Assert.Equal({ContextItemVisibility.Visible, ContextItemVisibility.Hidden, ContextItemVisibility.Visible, ContextItemVisibility.Visible, ContextItemVisibility.Visible}, Enumerable.Range(1, 5).Select(Function(n) Context(e, n).Visibility).ToArray())
+                            nLeftOpen = LeftOpen(Sub() ClickContext(e, 1))
                             ClickContext(e, 3)
                             For r = 0 To d.GridView.RowCount - 1
                                 oRows.Add(d.GridView.GetRowCellValue(r, "ID_Art") & "=" & d.GridView.GetRowCellValue(r, "TaxonID") & " " & d.GridView.GetRowCellValue(r, "Art_Werbeo"))
                             Next
                             f.DialogResult = DialogResult.OK
                         End Sub)
+            Assert.Equal(0L, nLeftOpen)
             Assert.Equal(4, oRows.Count)
             Assert.Contains("105=2001 Bufo bufo", oRows)
             Assert.Contains("101=0 - keine Art gefunden -", oRows)
@@ -333,6 +357,7 @@ Public Class CloudWerbeoTests
         Try
             Dim p = OpenWerbeo(oForm, Import, 202)
             Dim oRows As List(Of String) = Nothing, oPicked As List(Of String) = Nothing, oTexts As List(Of String) = Nothing
+            Dim nLeftOpen As Long = -1
             ' The handler runs inside the timer's tick: the dialogs it opens need their own timer (Inside).
             WithDialogs(Sub() p.PerformClick(),
                         Sub(f)
@@ -340,7 +365,7 @@ Public Class CloudWerbeoTests
                             Dim e = d.AccordionControlElement
                             Inside(Sub() ClickContext(e, 2), Input("bufo"))         ' one hit: taken
                             oTexts = Inside(Sub() ClickContext(e, 2), Input("io"), Choose("Inachis")) ' several: chosen from a list
-                            ClickContext(e, 3)                                          ' matching with frmProgress
+                            nLeftOpen = LeftOpen(Sub() ClickContext(e, 3))              ' matching with frmProgress
                             oRows = MappingRows(d)
                             Dim n = oRows.IndexOf("2005 Inachis io=0")
                             Inside(Sub() DoubleClickRow(f, n), Choose("Kohlmeise"))
@@ -350,6 +375,7 @@ Public Class CloudWerbeoTests
                             f.DialogResult = DialogResult.OK
                         End Sub)
             Assert.Equal({"2001 Bufo bufo=105", "2005 Inachis io=0"}, oRows.OrderBy(Function(s) s))
+            Assert.Equal(0L, nLeftOpen)
             Assert.Contains("Taxon auswählen", oTexts(1))
             Assert.Equal({"2005 Inachis io=101"}, oPicked)
             ' MappingChanged saved the configuration.

@@ -149,6 +149,20 @@ Public Class ConfigurationTests
         CloseMain(oForm)
         Assert.Equal("beim Schließen", ReadConfig().ServiceItems(1).Beschreibung)
         Assert.False(ReadConfig().ServiceItems(1).DoWork)
+
+        ' The service's base folder from the registry (BasisPath): Config.xml goes to its Config folder.
+        Dim sBasis As String = Path.Combine(Path.GetDirectoryName(Environment.GetEnvironmentVariable("PUBLIC")), "basis")
+        Directory.CreateDirectory(Path.Combine(sBasis, "melrevik GmbH", "MBCS_Service"))
+        Using k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\melrevik GmbH\MBCS_Service") : k.SetValue("BasisPath", sBasis) : End Using
+        Try
+            oForm = ShowMain()
+            oTexts = WithDialogs(Sub() ClickRibbon(oForm, "Speichern"), Answer(DialogResult.OK))
+            CloseMain(oForm)
+            Assert.Contains("Die Konfiguration wurde gespeichert.", oTexts.Single)
+            Assert.True(File.Exists(Path.Combine(sBasis, "melrevik GmbH", "MBCS_Service", "Config", "Config.xml")))
+        Finally
+            Using k = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\melrevik GmbH\MBCS_Service", True) : k.DeleteValue("BasisPath") : End Using
+        End Try
     End Sub
 
     <Fact>
@@ -291,6 +305,10 @@ Public Class ConfigurationTests
             .Service_BenutzerSQL.lstSQL.SelectedIndex = 1
             WithDialogs(Sub() .Service_BenutzerSQL.cmdUserSQLRemove.PerformClick(), Answer(DialogResult.Yes))
             Section(oForm, 10) : .Service_Sicherungen.txtBackupPath.Value = "/tmp/sicherung" : .Service_Sicherungen.cboBackupIntervall.Value = 2
+            For Each oPath As Control In {.Service_Sicherungen.txtBackupPath, .Service_Sicherungen.txtBackupCopyPath}
+                ' The directory fields browse for a folder.
+                Assert.Contains("Bitte wählen Sie einen Pfad für die", WithDialogs(Sub() AllControls(oPath).OfType(Of Button).First.PerformClick()).Single)
+            Next
             Section(oForm, 11) : .Service_Datenpflege_Common.chkDoWork_Datenpflege_Indizes.Checked = True
             Section(oForm, 12) : .Service_ProxySettings.Modus = 2 : .Service_ProxySettings.Adresse = "proxy.local" : .Service_ProxySettings.Port = "3128"
             Section(oForm, 13) : .Service_LogProperties.chkDoWork_LogCloudDetails.Checked = True
@@ -307,6 +325,11 @@ Public Class ConfigurationTests
             Assert.Equal({"UPDATE tblDaten SET Flag_Service=0"}, .Service_BenutzerSQL.lstSQL.Items.Cast(Of String))
             Section(oForm, 4)
             Assert.Equal("tblExport", .Service_DatenTransfer.txtDatenTransferTableName.Value)
+            ' Deselected (Ctrl+click) and selected again, the database keeps its fields.
+            .grdViewDataBase.ClearSelection()
+            .grdViewDataBase.SelectRow(0)
+            Application.DoEvents()
+            Assert.Equal(1, .Service_DatenTransfer.lstFields.Items.Count)
         End With
         CloseMain(oForm)
 

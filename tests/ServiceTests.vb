@@ -296,5 +296,18 @@ Public Class ServiceTests
         oTexts = WithDialogs(Sub() bExit = oApp.Raise(oError), Sub(f) AllControls(f).OfType(Of Button).Single(Function(b) b.Text = "Nein").PerformClick())
         Assert.True(bExit)
         Assert.StartsWith("MultiBaseCS: ", Assert.Single(oTexts))
+        ' A cause that was never thrown has no trace: its empty line in the call list is skipped.
+        Try
+            Throw New Exception("Speichern fehlgeschlagen.", New IO.IOException("Datei gesperrt"))
+        Catch ex As Exception
+            oError = ex
+        End Try
+        oTexts = WithDialogs(Sub() bExit = oApp.Raise(oError), Sub(f) AllControls(f).OfType(Of Button).Single(Function(b) b.Text = "Ja").PerformClick())
+        Assert.False(bExit)
+        Assert.Contains("Speichern fehlgeschlagen.", Assert.Single(oTexts))
+        ' An error with no trace at all: the plain message box asks.
+        oTexts = WithDialogs(Sub() bExit = oApp.Raise(New Exception("Ohne Aufrufliste")), Answer(DialogResult.No))
+        Assert.True(bExit)
+        Assert.StartsWith("Unbehandelte Ausnahme: ", Assert.Single(oTexts))
     End Sub
 End Class

@@ -20,8 +20,8 @@ Namespace My
         End Sub
 
         ''' <summary>
-        ''' Returns True when the program should end. Any failure inside returns False, so the
-        ''' program keeps running without a dialog.
+        ''' Returns True when the program should end. Any failure inside is thrown on, so the
+        ''' handler's plain message box asks instead.
         ''' </summary>
         Private Function ShowErrorMessage(ByRef exc As Exception) As Boolean
             Dim callerTrace As New StackTrace()
@@ -67,7 +67,8 @@ Namespace My
                     ' Reading backwards turns the innermost-first traces into call order, from the
                     ' entry point down to the deepest throw.
                     For i As Integer = lines.GetUpperBound(0) To lines.GetLowerBound(0) Step -1
-                        ' Each line must contain "("; "   bei A.B(x)" becomes "A.B".
+                        ' "   bei A.B(x)" becomes "A.B"; lines without "(" (separators, empty lines) are skipped.
+                        If lines(i).IndexOf("(") < 1 Then Continue For
                         line = lines(i).ToString().Substring(1, lines(i).IndexOf("(") - 1).Trim()
                         If line.StartsWith("bei ") Then line = line.Substring(4).Trim()
                         ' Repeated neighbouring entries are written once.
@@ -90,7 +91,7 @@ Namespace My
                 End If
                 Return False
             Catch ex As Exception
-                Return False
+                Throw
             End Try
         End Function
     End Class

@@ -73,7 +73,7 @@ Namespace NORNERIO.MultiBaseCS.Interfaces
             Dim oRegistry As New NORNERIO.Standard.BaseClasses.clsRegistry
             Dim sBase As String = oRegistry.GetSetting(NORNERIO.Standard.BaseClasses.clsRegistry.eRegistryType.HKEY_LOCAL_MACHINE, "Software\melrevik GmbH\MBCS_Service", "BasisPath", "")
             ' The same folder as frmMain's BasePath and GetXMLFileName.
-            If sBase.Trim <> "" AndAlso IO.Directory.Exists(sBase & "\melrevik GmbH\MBCS_Service") Then Return sBase & "\melrevik GmbH\MBCS_Service\MBCS_Service\Config\Config.xml"
+            If sBase.Trim <> "" AndAlso IO.Directory.Exists(sBase & "\melrevik GmbH\MBCS_Service") Then Return sBase & "\melrevik GmbH\MBCS_Service\Config\Config.xml"
             Return Environment.ExpandEnvironmentVariables("%PUBLIC%") & "\melrevik GmbH\MBCS_Service\Config\Config.xml"
         End Function
     End Class
