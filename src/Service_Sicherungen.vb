@@ -8,10 +8,10 @@ Public Class Service_Sicherungen
     ''' Both directory fields choose their folder in a folder browser.
     ''' </summary>
     Public Sub InitControl()
-        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Verzeichnisse
+        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Einträge
         txtBackupPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowserDialog
 
-        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Verzeichnisse
+        'Stellt das Steuerelement zur Dateiauswahl in den Modus für Einträge
         txtBackupCopyPath.DialogType = NORNERIO.Standard.Controls.DevEx.EingabeFileDialog.eDialogType.FolderBrowserDialog
 
         'Für das Feld - letzte Sicherungen
