@@ -82,7 +82,7 @@ Public Class Service_Log
             End If
 
             Dim sFolder As String = GetProtokolleFolderName()
-            Dim objShello As Microsoft.WindowsAPICodePack.Shell.ShellObject = Microsoft.WindowsAPICodePack.Shell.ShellObject.FromParsingName(sFolder)
+            Dim objShellFolder As Microsoft.WindowsAPICodePack.Shell.ShellObject = Microsoft.WindowsAPICodePack.Shell.ShellObject.FromParsingName(sFolder)
 
             With _Explorer
 
@@ -91,7 +91,7 @@ Public Class Service_Log
                 .NavigationOptions.PaneVisibility.Preview = Microsoft.WindowsAPICodePack.Controls.PaneVisibilityState.Hide
                 .NavigationOptions.PaneVisibility.Commands = Microsoft.WindowsAPICodePack.Controls.PaneVisibilityState.Hide
 
-                .Navigate(objShello)
+                .Navigate(objShellFolder)
                 .ContentOptions.NoSubfolders = True
                 .ContentOptions.AutoArrange = True
                 .ContentOptions.ExtendedTiles = False

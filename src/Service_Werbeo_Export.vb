@@ -89,7 +89,7 @@ Public Class Service_Werbeo_Export
 
     Private Sub RefreshSurveys(ByVal ID_Survey_Selected As Integer)
 
-        Dim strInfo As String
+        Dim SessionToken As String
         Dim SurveyList As New SortedList(Of String, clsREST_Werbeo_Survey)
         Dim selectionFound As Boolean = False
 
@@ -104,8 +104,8 @@ Public Class Service_Werbeo_Export
         Try
             ' Before every list fetch the login is checked again; an empty answer leaves only the
             ' placeholder entry. If the portal can't be reached, the project chosen so far stays.
-            strInfo = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
-            If strInfo = "" Then
+            SessionToken = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
+            If SessionToken = "" Then
                 Exit Sub
             End If
             SurveyList = Rest.GetSurveys(txtPortal.Value)
@@ -134,7 +134,7 @@ Public Class Service_Werbeo_Export
 
     Private Sub RefreshPortals(ByVal ID_Portal_Selected As Integer)
 
-        Dim strInfo As String
+        Dim SessionToken As String
         Dim PortalList As New SortedList(Of String, Integer)
         Dim selectionFound As Boolean = False
 
@@ -150,8 +150,8 @@ Public Class Service_Werbeo_Export
         If txtPassword.Value.Trim = "" Then Exit Sub
 
         Try
-            strInfo = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
-            If strInfo = "" Then
+            SessionToken = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
+            If SessionToken = "" Then
                 Exit Sub
             End If
             PortalList = Rest.GetPortals()
@@ -252,7 +252,7 @@ Public Class Service_Werbeo_Export
 #Region "Control Events"
 
     Private Sub cmdCheckData_Click(sender As Object, e As EventArgs) Handles cmdCheckData.Click
-        Dim strInfo As String = ""
+        Dim SessionToken As String = ""
         Dim ID_Portal As Integer = 0
         Dim ID_Survey As Integer = 0
 
@@ -272,8 +272,8 @@ Public Class Service_Werbeo_Export
         Application.DoEvents()
 
         Try
-            strInfo = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
-            If strInfo = "" Then
+            SessionToken = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
+            If SessionToken = "" Then
                 UseWaitCursor = False
                 Cursor = Cursors.Default
                 Application.DoEvents()

@@ -142,7 +142,7 @@ Public Class Service_Werbeo_Import
     ''' portal on every call.
     ''' </summary>
     Private Sub RefreshSurveys(ID_Survey_Selected As Integer)
-        Dim Username As String
+        Dim SessionToken As String
         Dim lstSurveys As New SortedList(Of String, clsREST_Werbeo_Survey)
         Dim exists As Boolean = False
         txtSurvey.Clear()
@@ -154,8 +154,8 @@ Public Class Service_Werbeo_Import
         If txtPassword.Value.Trim = "" Then Exit Sub
 
         Try
-            Username = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
-            If Username = "" Then Exit Sub
+            SessionToken = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
+            If SessionToken = "" Then Exit Sub
             lstSurveys = Rest.GetSurveys(CInt(txtPortal.Value))
         Catch ex As Exception
             ' The portal can't be reached: the survey chosen so far stays, so a save keeps it.
@@ -185,7 +185,7 @@ Public Class Service_Werbeo_Import
     ''' value.
     ''' </summary>
     Private Sub RefreshPortals(ID_Portal_Selected As Integer)
-        Dim Username As String
+        Dim SessionToken As String
         Dim lstPortals As New SortedList(Of String, Integer)
         Dim exists As Boolean = False
         txtPortal.Clear()
@@ -198,8 +198,8 @@ Public Class Service_Werbeo_Import
         If txtPassword.Value.Trim = "" Then Exit Sub
 
         Try
-            Username = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
-            If Username = "" Then Exit Sub
+            SessionToken = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
+            If SessionToken = "" Then Exit Sub
             lstPortals = Rest.GetPortals()
         Catch ex As Exception
             ' The portal can't be reached: the portal chosen so far stays, so a save keeps it.
@@ -358,7 +358,7 @@ Public Class Service_Werbeo_Import
         conNorm = Nothing
     End Sub
     Private Sub cmdCheckData_Click(sender As Object, e As EventArgs) Handles cmdCheckData.Click
-        Dim Username As String = ""
+        Dim SessionToken As String = ""
         Dim ID_Portal_Selected As Integer = 0
         Dim ID_Survey_Selected As Integer = 0
         If txtUsername.Value.Trim = "" Then
@@ -376,8 +376,8 @@ Public Class Service_Werbeo_Import
         Try
             ' The login is checked first, so invalid credentials get their own message instead of
             ' silently empty lists.
-            Username = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
-            If Username = "" Then
+            SessionToken = Rest.CheckLoginData(txtUsername.Value.Trim, txtPassword.Value.Trim)
+            If SessionToken = "" Then
                 Me.UseWaitCursor = False
                 Me.Cursor = Cursors.Default
                 Application.DoEvents()

@@ -626,7 +626,7 @@ Partial Public Class frmMain
             ServiceController = New ServiceController(_AppTitle)
 
             Try
-                Dim tst = ServiceController.ServiceName
+                Dim strServiceName = ServiceController.ServiceName
             Catch ex As Exception
                 DevPanel.Text = "Der Windows-Dienst «MultiBaseCS Service» ist nicht vorhanden. / " & ex.Message
 
@@ -2031,8 +2031,8 @@ Partial Public Class frmMain
     End Sub
 #End Region
 
-#Region ".Events.Service_Log"
-    Private Sub Service_Log_SendProtokolle() Handles Service_LogProperties.SendProtokolle
+#Region ".Events.Service_LogProperties"
+    Private Sub Service_LogProperties_SendProtokolle() Handles Service_LogProperties.SendProtokolle
         SendProtokolle()
     End Sub
 #End Region
@@ -2176,8 +2176,8 @@ Partial Public Class frmMain
         FillList(PreserveSelection:=True)
     End Sub
 
-#Region ".Events.Service_Werbeo_Export"
-    Public Sub Service_Werbeo_Export_MappingChanged() Handles Service_Werbeo_Export.MappingChanged, Service_Werbeo_Import.MappingChanged
+#Region ".Events.Service_Werbeo"
+    Public Sub Service_Werbeo_MappingChanged() Handles Service_Werbeo_Export.MappingChanged, Service_Werbeo_Import.MappingChanged
         'Daten speichern
         SaveData(False)
     End Sub

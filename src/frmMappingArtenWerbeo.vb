@@ -676,7 +676,7 @@ Public Class frmMappingArtenWerbeo
         Dim intTaxonID As Integer = 0
         Dim strArtname As String = ""
         Dim strArt_Wissenschaftlich As String = ""
-        Dim lstNotFound As SortedSet(Of String) = Nothing
+        Dim lstSynonymIDs As SortedSet(Of String) = Nothing
         Dim lstIDs As New List(Of Integer)
 
         If Username.Trim = "" Then
@@ -757,15 +757,15 @@ Public Class frmMappingArtenWerbeo
                 End If
             End If
 
-            ' lstNotFound starts as Nothing. GetTaxonID must supply it whenever it returns no
+            ' lstSynonymIDs starts as Nothing. GetTaxonID must supply it whenever it returns no
             ' positive ID, because the ElseIf below reads its Count.
-            intTaxonID = Rest.GetTaxonID(SessionToken, ID_Portal, strArtname, lstNotFound)
+            intTaxonID = Rest.GetTaxonID(SessionToken, ID_Portal, strArtname, lstSynonymIDs)
             ' The result is stored in TaxonName. It is either the matched name or one of the two
             ' markers, so the grid shows why the row has no taxon. A non-positive TaxonID leaves
             ' the entry queued for the next refresh.
             If intTaxonID > 0 Then
                 strArt_Wissenschaftlich = strArtname
-            ElseIf lstNotFound.Count > 0 Then
+            ElseIf lstSynonymIDs.Count > 0 Then
                 strArt_Wissenschaftlich = "- keine Zuordnung -"
             Else
                 strArt_Wissenschaftlich = "- keine Art gefunden -"

@@ -581,7 +581,7 @@ Public Class frmMappingArtenWerbeoDevEx
                             lstColumns = New List(Of String)
 
                             ' Inhaltsdaten laden...
-                            Dim list2 As New DevEx.frmListSearch
+                            Dim dlgListSearch As New DevEx.frmListSearch
                             _DataTable_ArtSearch?.Dispose()
                             _DataTable_ArtSearch = Nothing
                             _DataTable_ArtSearch = New DataTable
@@ -601,7 +601,7 @@ Public Class frmMappingArtenWerbeoDevEx
 
                             lstColumns.Add("Art_Werbeo")
 
-                            With list2
+                            With dlgListSearch
                                 .Datatable = _DataTable_ArtSearch
                                 ' With TaxonID as the index column, SelectedValue is the TaxonID.
                                 ' The name is then fetched again from the portal by that ID.
@@ -613,13 +613,13 @@ Public Class frmMappingArtenWerbeoDevEx
                                 .MultiSelect = False
                             End With
 
-                            If list2.ShowDialog = DialogResult.OK Then
+                            If dlgListSearch.ShowDialog = DialogResult.OK Then
 
                                 ' Kein Taxon ausgewählt?
-                                If list2.SelectedValue Is Nothing Then
+                                If dlgListSearch.SelectedValue Is Nothing Then
                                     Exit Sub
                                 Else
-                                    taxonID = list2.SelectedValue
+                                    taxonID = dlgListSearch.SelectedValue
                                     taxonName = Rest.GetTaxonName(SessionToken, ID_Portal, taxonID)
                                 End If
 
@@ -729,7 +729,7 @@ Public Class frmMappingArtenWerbeoDevEx
         Dim conn As Object = Nothing
 
         Dim msg As frmProgress
-        Dim lstArtIDs As New List(Of Integer)
+        Dim lstTaxonIDs As New List(Of Integer)
         Dim artname As String = ""
         Dim werbeoTaxonId As Integer = 0
         Dim artID As Integer = 0
@@ -750,7 +750,7 @@ Public Class frmMappingArtenWerbeoDevEx
             ' Keys are collected first because the loop below removes and re-adds entries in
             ' Mapping, which cannot happen while a For Each walks the same dictionary.
             If item.Value.ID_Art = 0 Then
-                lstArtIDs.Add(item.Key)
+                lstTaxonIDs.Add(item.Key)
             End If
 
         Next
@@ -758,7 +758,7 @@ Public Class frmMappingArtenWerbeoDevEx
         msg = New frmProgress(False)
         With msg
             .MinValue = 0
-            .MaxValue = lstArtIDs.Count
+            .MaxValue = lstTaxonIDs.Count
             .Increment = 1
             .Value = 0
             .AllowCancel = True
@@ -769,7 +769,7 @@ Public Class frmMappingArtenWerbeoDevEx
         ' Fortschrittsanzeige aktualisieren
         System.Windows.Forms.Application.DoEvents()
 
-        For Each werbeoTaxonId In lstArtIDs
+        For Each werbeoTaxonId In lstTaxonIDs
 
             ' Fortschrittsanzeige aktualisieren
             msg.PerformStep()
@@ -833,7 +833,7 @@ Public Class frmMappingArtenWerbeoDevEx
         Dim w_Name As String = ""
         Dim artName As String = ""
 
-        Dim lstTaxaIDs As New List(Of Integer)
+        Dim lstArtIDs As New List(Of Integer)
         Dim msg As frmProgress
         Dim SynonymIds As SortedSet(Of String) = Nothing
 
@@ -866,7 +866,7 @@ Public Class frmMappingArtenWerbeoDevEx
             ' TaxonID 0 marks an entry as unassigned. AddArten creates entries in exactly this
             ' state.
             If item.Value.TaxonID = 0 Then
-                lstTaxaIDs.Add(item.Key)
+                lstArtIDs.Add(item.Key)
             End If
 
         Next
@@ -874,7 +874,7 @@ Public Class frmMappingArtenWerbeoDevEx
         msg = New frmProgress(False)
         With msg
             .MinValue = 0
-            .MaxValue = lstTaxaIDs.Count
+            .MaxValue = lstArtIDs.Count
             .Increment = 1
             .Value = 0
             .AllowCancel = True
@@ -885,8 +885,8 @@ Public Class frmMappingArtenWerbeoDevEx
         ' Fortschrittsanzeige aktualisieren
         System.Windows.Forms.Application.DoEvents()
 
-        ' Taxon-ID's durchlaufen
-        For Each mbcs_id In lstTaxaIDs
+        ' Art-ID's durchlaufen
+        For Each mbcs_id In lstArtIDs
 
             ' Fortschrittsanzeige aktualisieren
             msg.PerformStep()
@@ -962,7 +962,7 @@ Public Class frmMappingArtenWerbeoDevEx
         Dim lstColumns As New List(Of String)
         Dim ID_Art As Integer = 0
         Dim TaxonID As Integer = 0
-        Dim ArtName_MultilBaseCS As String = ""
+        Dim ArtName_MultiBaseCS As String = ""
         Dim ArtName_Werbeo As String = ""
 
         ' Ohne Datenbankverbindungszeichenfolge kein Datenbankabzug möglich
@@ -1010,7 +1010,7 @@ Public Class frmMappingArtenWerbeoDevEx
 
             ' Taxoninformationen ermitteln und in das Mapping übertragen
             ID_Art = CType(list.SelectedValue, Integer)
-            ArtName_MultilBaseCS = CType(_Application.NetObjects.Access.DLookup(conn, "Art_Wissenschaftlich", "tblArten", "ID_Art=" & CStr(ID_Art), 30, Nothing, False), String)
+            ArtName_MultiBaseCS = CType(_Application.NetObjects.Access.DLookup(conn, "Art_Wissenschaftlich", "tblArten", "ID_Art=" & CStr(ID_Art), 30, Nothing, False), String)
 
             ' Datenbestand entladen
             _Application.NetObjects.Access.CloseConnection(conn, True)
@@ -1018,14 +1018,14 @@ Public Class frmMappingArtenWerbeoDevEx
             ' The entry is replaced as a whole. The key and the Werbeo name stay, and only the
             ' species part changes.
             If Mapping.ContainsKey(TaxonID) Then Call Mapping.Remove(TaxonID)
-            Call Mapping.Add(TaxonID, New clsMBCSServiceItem.udtWerbeoTaxonMapping() With {.TaxonID = TaxonID, .TaxonName = ArtName_Werbeo, .ID_Art = ID_Art, .Art_Wissenschaftlich = ArtName_MultilBaseCS})
+            Call Mapping.Add(TaxonID, New clsMBCSServiceItem.udtWerbeoTaxonMapping() With {.TaxonID = TaxonID, .TaxonName = ArtName_Werbeo, .ID_Art = ID_Art, .Art_Wissenschaftlich = ArtName_MultiBaseCS})
 
             ' Markiertes Taxon in das Mapping übertragen
             With CType(DataGrid_ArtMapping.MainView, GridView)
                 ' Only the clicked row is updated instead of calling RefreshList, so the grid
                 ' keeps its position and the database is not read again.
                 .SetRowCellValue(e.RowHandle, "ID_Art", ID_Art)
-                .SetRowCellValue(e.RowHandle, "Art_MultiBaseCS", ArtName_MultilBaseCS)
+                .SetRowCellValue(e.RowHandle, "Art_MultiBaseCS", ArtName_MultiBaseCS)
             End With
 
             ' die Darstellung des DataGrid aktualisieren
@@ -1147,7 +1147,7 @@ Public Class frmMappingArtenWerbeoDevEx
 
     End Sub
 
-    Private Sub FormFooterDev1_OKButtonClick() Handles FormFooter.OKButtonClick
+    Private Sub FormFooter_OKButtonClick() Handles FormFooter.OKButtonClick
         ' The OK button is labelled Close and returns DialogResult.OK with Mapping as it stands.
         Me.DialogResult = DialogResult.OK
         Me.Close()
