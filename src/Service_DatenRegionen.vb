@@ -140,9 +140,7 @@ Public Class Service_DatenRegionen
     ''' The result is not used; the call refills the column list and shows a message on failure.
     ''' </summary>
     Private Sub txtDatenRegionenShapeFile_FileDialogFinished() Handles txtDatenRegionenShapeFile.FileDialogFinished
-        Dim ret As Boolean
-
-        ret = Me.CheckShapeFile(True)
+        Me.CheckShapeFile(True)
     End Sub
 
     Private Sub txtDatenRegionenShapeFile_FileValidating(Sender As Object, ByRef Cancel As Boolean) Handles txtDatenRegionenShapeFile.FileValidating

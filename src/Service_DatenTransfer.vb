@@ -31,7 +31,7 @@ Public Class Service_DatenTransfer
         txtDatenTransferTableName.Value = ""
         txtDatenTransferWhereClause.Value = ""
         txtDatenTransferSchemaName.Value = ""
-        cboDatenTransferEPSG.EPSG = 4326
+        cboDatenTransferEPSG.EPSG = NORNERIO.Standard.GIS.clsCoordinateSystems.eKnownEPSGSystems.WorldGCS2000
         txtDatenTransferSchemaName.IsReadOnly = True
 
         ' New lists: the old ones may be the loaded item's own, which must keep its fields.
@@ -83,7 +83,7 @@ Public Class Service_DatenTransfer
             txtDatenTransferConnectionString.Value = ""
             txtDatenTransferConnectionString.Tag = ""
         End If
-        oUDL.FromConnectionString(clsGlobalFunctions.NZ(sConnectionString, ""))
+        oUDL.FromConnectionString(sConnectionString)
         Select Case oUDL.DBMS
             Case eDBMS.ORACLE_DB
                 sDBDescription = "Oracle-DB: " & oUDL.DataSource & ", Schema: " & oUDL.UserID

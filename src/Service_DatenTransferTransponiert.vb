@@ -36,7 +36,7 @@ Public Class Service_DatenTransferTransponiert
         Me.txtDatenTransferJahrVon.Value = ""
         Me.txtDatenTransferJahrBis.Value = ""
         ' Resets to 4326, which differs from the designer default of 2397.
-        Me.cboDatenTransferEPSG.EPSG = 4326
+        Me.cboDatenTransferEPSG.EPSG = NORNERIO.Standard.GIS.clsCoordinateSystems.eKnownEPSGSystems.WorldGCS2000
         ' The schema field stays read-only until a PostgreSQL connection is set.
         Me.txtDatenTransferSchemaName.IsReadOnly = True
         ' New lists: the old ones may be the loaded item's own, which must keep its fields.
@@ -128,7 +128,7 @@ Public Class Service_DatenTransferTransponiert
             Me.txtDatenTransferConnectionString.Value = ""
             Me.txtDatenTransferConnectionString.Tag = ""
         End If
-        myData.FromConnectionString(CStr(clsGlobalFunctions.NZ(sConnectionString, "")))
+        myData.FromConnectionString(sConnectionString)
 
         Select Case myData.DBMS
             Case Enums.eDBMS.Oracle

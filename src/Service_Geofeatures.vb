@@ -30,9 +30,9 @@ Public Class Service_Geofeatures
     Public Sub InitControl()
         With cboGeofeaturesGenauigkeit
             .Clear()
-            .AddItem(CInt(1), "Keine Koordinaten berechnen")
-            .AddItem(CInt(2), "Letzte gültige Koordinate verwenden")
-            .AddItem(CInt(3), "Alle Koordinaten berechnen")
+            .AddItem(1, "Keine Koordinaten berechnen")
+            .AddItem(2, "Letzte gültige Koordinate verwenden")
+            .AddItem(3, "Alle Koordinaten berechnen")
         End With
 
         'Batch Accessibility Initialisierung

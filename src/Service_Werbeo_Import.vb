@@ -167,7 +167,7 @@ Public Class Service_Werbeo_Import
 
         For Each oSurvey In lstSurveys
             ' Surveys flagged as MultiBaseCS surveys are never offered for import.
-            If CBool(oSurvey.Value.IsMultiBaseCSSurvey) Then Continue For
+            If oSurvey.Value.IsMultiBaseCSSurvey Then Continue For
             txtSurvey.AddItem(oSurvey.Value.id, oSurvey.Value.name)
             If oSurvey.Value.id = ID_Survey_Selected Then exists = True
         Next

@@ -69,7 +69,7 @@ Namespace My
                     For i As Integer = lines.GetUpperBound(0) To lines.GetLowerBound(0) Step -1
                         ' "   bei A.B(x)" becomes "A.B"; lines without "(" (separators, empty lines) are skipped.
                         If lines(i).IndexOf("(") < 1 Then Continue For
-                        line = lines(i).ToString().Substring(1, lines(i).IndexOf("(") - 1).Trim()
+                        line = lines(i).Substring(1, lines(i).IndexOf("(") - 1).Trim()
                         If line.StartsWith("bei ") Then line = line.Substring(4).Trim()
                         ' Repeated neighbouring entries are written once.
                         If previous <> line Then
@@ -85,8 +85,8 @@ Namespace My
                     My.Forms.frmMain.Cursor = Cursors.Default
                 End If
                 answer = clsGlobalFunctions.ShowTaskDialog(My.Forms.frmMain, "MultiBaseCS", exc.Message & vbCrLf & vbCrLf & "Möchten Sie die Programmausführung fortsetzen?", TaskDialogIcon.Warning, cause, TaskDialogCommonButtons.Yes Or TaskDialogCommonButtons.No, callList, 270, "Falls Sie den Fehler nicht selber eingrenzen können, geben Sie bitte diese Informationen an den Anwender-Support weiter.", TaskDialogIcon.Information)
-                ' 6 is the Yes result; any other answer ends the program.
-                If Not answer = 6 Then
+                ' Any answer other than Yes ends the program.
+                If Not answer = DialogResult.Yes Then
                     Return True
                 End If
                 Return False
