@@ -145,7 +145,7 @@ Namespace DevExpress.XtraBars.Ribbon
         Private ReadOnly _Manager As New RibbonBarManager
         Private ReadOnly _ToolTip As New ToolTip
         Private ReadOnly _Menu As New ContextMenuStrip
-        Private ReadOnly _Views As New List(Of KeyValuePair(Of BarItem, Button))
+        Private ReadOnly _Buttons As New List(Of KeyValuePair(Of BarItem, Button))
         Private ReadOnly _Watched As New HashSet(Of BarItem)
         Private ReadOnly _Tabs As New List(Of KeyValuePair(Of RibbonPage, Rectangle))
         Private _Selected As RibbonPage
@@ -205,7 +205,7 @@ Namespace DevExpress.XtraBars.Ribbon
             If _InitCount > 0 Then Return
             Dim oVisible As List(Of RibbonPage) = Pages.Where(Function(p) p.Visible).ToList()
             If _Selected Is Nothing OrElse Not oVisible.Contains(_Selected) Then _Selected = oVisible.FirstOrDefault()
-            _Views.Clear()
+            _Buttons.Clear()
             For Each oOld As Control In _PageHost.Controls.Cast(Of Control).ToList()
                 oOld.Dispose()
             Next
@@ -270,7 +270,7 @@ Namespace DevExpress.XtraBars.Ribbon
             AddHandler oButton.MouseLeave, Sub(s, e) _Manager.OnHighlight(Nothing)
             _ToolTip.SetToolTip(oButton, oItem.Hint)
             UpdateButton(oItem, oButton)
-            _Views.Add(New KeyValuePair(Of BarItem, Button)(oItem, oButton))
+            _Buttons.Add(New KeyValuePair(Of BarItem, Button)(oItem, oButton))
             If _Watched.Add(oItem) Then AddHandler oItem.Changed, AddressOf ItemChanged
             Return oButton
         End Function
@@ -286,8 +286,8 @@ Namespace DevExpress.XtraBars.Ribbon
         End Sub
 
         Private Sub ItemChanged(ByVal oItem As BarItem)
-            For Each oView As KeyValuePair(Of BarItem, Button) In _Views
-                If oView.Key Is oItem Then UpdateButton(oItem, oView.Value)
+            For Each oButton As KeyValuePair(Of BarItem, Button) In _Buttons
+                If oButton.Key Is oItem Then UpdateButton(oItem, oButton.Value)
             Next
         End Sub
 
@@ -301,8 +301,7 @@ Namespace DevExpress.XtraBars.Ribbon
             For Each oSub As BarItem In oItem.DropDownItems
                 Dim oEntry As New ToolStripMenuItem(oSub.Caption, oSub.Glyph) With {.Enabled = oSub.Enabled}
                 If TypeOf oSub Is BarButtonItem Then oEntry.Checked = CType(oSub, BarButtonItem).Down
-                Dim oTarget As BarItem = oSub
-                AddHandler oEntry.Click, Sub(s, e) oTarget.PerformClick(_Manager)
+                AddHandler oEntry.Click, Sub(s, e) oSub.PerformClick(_Manager)
                 _Menu.Items.Add(oEntry)
             Next
             _Menu.Show(oButton, New Point(0, oButton.Height))
@@ -344,8 +343,8 @@ Namespace DevExpress.XtraBars.Ribbon
             BackColor = Style.BackColor
             ForeColor = Style.TextColor
             _PageHost.BackColor = Style.BackColor
-            For Each oView As KeyValuePair(Of BarItem, Button) In _Views
-                oView.Value.FlatAppearance.MouseOverBackColor = Style.HotColor
+            For Each oButton As KeyValuePair(Of BarItem, Button) In _Buttons
+                oButton.Value.FlatAppearance.MouseOverBackColor = Style.HotColor
             Next
             Invalidate(True)
         End Sub

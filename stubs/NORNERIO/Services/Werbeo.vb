@@ -41,7 +41,7 @@ Namespace NORNERIO.MultiBaseCS.BaseClasses
 
         Private Function Portals() As IEnumerable(Of XElement)
             If _Account Is Nothing Then Return New List(Of XElement)
-            Dim sIDs() As String = CStr(_Account.@Portals).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim sIDs() As String = _Account.@Portals.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
             Return LoadData().Elements("Portal").Where(Function(p) sIDs.Contains(p.@ID))
         End Function
 

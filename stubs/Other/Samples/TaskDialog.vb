@@ -54,10 +54,9 @@ Namespace Microsoft.Samples
                            New With {.Flag = TaskDialogCommonButtons.Yes, .Text = "Ja", .Result = 6},
                            New With {.Flag = TaskDialogCommonButtons.OK, .Text = "OK", .Result = 1}}
                 If (Buttons And b.Flag) = 0 Then Continue For
-                Dim r = b.Result
                 Dim btn As New Button With {.Text = b.Text, .Name = "btn" & b.Flag.ToString, .MinimumSize = New Size(80, 0), .AutoSize = True}
                 AddHandler btn.Click, Sub()
-                                          Result = r
+                                          Result = b.Result
                                           Close()
                                       End Sub
                 bar.Controls.Add(btn)
