@@ -1,9 +1,10 @@
 Imports System.Reflection
 Imports MBCS_Service_Config
 Imports DevExpress.Utils
+Imports NORNERIO.MultiBaseCS.BaseClasses.clsCloudSync
 
-''' <summary>Shared steps of the T6 tests: a configured PostgreSQL item and the sections.</summary>
-Friend Module T6Steps
+''' <summary>Steps shared by the GIS and Cloud/Werbeo tests: a configured PostgreSQL item and the sections.</summary>
+Friend Module MainWindowSteps
     ''' <summary>Main window with the test database entered through "Datenbank hinzufügen".</summary>
     Function MainWithDatabase() As frmMain
         ResetDatabase()
@@ -174,8 +175,8 @@ Public Class CloudWerbeoTests
             Section(oForm, Cloud)
             Dim c = oForm.Service_Cloud
             Dim oTexts = WithDialogs(Sub()
-                                         c.cboCloudModus.Value = 3 : c.cboCloudModus.Value = 1 : c.cboCloudModus.Value = 3
-                                         c.cboCloudModus.Value = 2
+                                         c.cboCloudModus.Value = eCloudModus.NurDownload : c.cboCloudModus.Value = eCloudModus.Synchronisation : c.cboCloudModus.Value = eCloudModus.NurDownload
+                                         c.cboCloudModus.Value = eCloudModus.NurUpload
                                          c.chkSyncAllDaten.Checked = True : c.chkSyncAllGeometrie.Checked = True
                                      End Sub, Answer(DialogResult.OK), Answer(DialogResult.OK), Answer(DialogResult.OK))
             Assert.Equal(3, oTexts.Count)
@@ -184,7 +185,7 @@ Public Class CloudWerbeoTests
             Section(oForm, Export)
             oTexts = WithDialogs(Sub()
                                      Section(oForm, Cloud)
-                                     c.cboCloudModus.Value = 3
+                                     c.cboCloudModus.Value = eCloudModus.NurDownload
                                  End Sub, Answer(DialogResult.OK))
             Assert.Single(oTexts)
         Finally
@@ -197,24 +198,24 @@ Public Class CloudWerbeoTests
         Dim oForm = MainWithDatabase()
         Try
             Section(oForm, Export)
-            Dim x = oForm.Service_Werbeo_Export
-            x.txtUsername.Value = "kartierer@example.org" : x.txtPassword.Value = "falsch"
-            Dim oTexts = WithDialogs(Sub() x.cmdCheckData.PerformClick(), Answer(DialogResult.OK))
+            Dim oExport = oForm.Service_Werbeo_Export
+            oExport.txtUsername.Value = "kartierer@example.org" : oExport.txtPassword.Value = "falsch"
+            Dim oTexts = WithDialogs(Sub() oExport.cmdCheckData.PerformClick(), Answer(DialogResult.OK))
             Assert.Contains("gültige Zugangsdaten", oTexts.Single())
-            x.txtPassword.Value = "werbeo"
-            oTexts = WithDialogs(Sub() x.cmdCheckData.PerformClick(), Answer(DialogResult.OK))
+            oExport.txtPassword.Value = "werbeo"
+            oTexts = WithDialogs(Sub() oExport.cmdCheckData.PerformClick(), Answer(DialogResult.OK))
             Assert.Contains("erfolgreich", oTexts.Single())
-            Assert.Equal({"- keine Auswahl -", "Fauna Sachsen", "Flora Mecklenburg-Vorpommern"}, ComboTexts(x.txtPortal))
-            x.txtPortal.Value = 1
-            Assert.Equal({"- keine Auswahl -", "MultiBaseCS Kartierung", "MultiBaseCS Monitoring"}, ComboTexts(x.txtSurvey))
-            x.txtSurvey.Value = 103
+            Assert.Equal({"- keine Auswahl -", "Fauna Sachsen", "Flora Mecklenburg-Vorpommern"}, ComboTexts(oExport.txtPortal))
+            oExport.txtPortal.Value = 1
+            Assert.Equal({"- keine Auswahl -", "MultiBaseCS Kartierung", "MultiBaseCS Monitoring"}, ComboTexts(oExport.txtSurvey))
+            oExport.txtSurvey.Value = 103
             Section(oForm, Import)
-            Dim i = oForm.Service_Werbeo_Import
-            i.txtUsername.Value = "flora@example.org" : i.txtPassword.Value = "flora"
-            WithDialogs(Sub() i.cmdCheckData.PerformClick(), Answer(DialogResult.OK))
-            i.txtPortal.Value = 1
-            Assert.Equal({"- keine Auswahl -", "Florenatlas Meldungen"}, ComboTexts(i.txtSurvey))
-            i.txtSurvey.Value = 102
+            Dim oImport = oForm.Service_Werbeo_Import
+            oImport.txtUsername.Value = "flora@example.org" : oImport.txtPassword.Value = "flora"
+            WithDialogs(Sub() oImport.cmdCheckData.PerformClick(), Answer(DialogResult.OK))
+            oImport.txtPortal.Value = 1
+            Assert.Equal({"- keine Auswahl -", "Florenatlas Meldungen"}, ComboTexts(oImport.txtSurvey))
+            oImport.txtSurvey.Value = 102
             Save(oForm)
             oForm = Reopen(oForm)
             Section(oForm, Export)
@@ -271,10 +272,10 @@ Public Class CloudWerbeoTests
     Public Sub MappingExportAddsSpeciesMatchesTaxaAndSaves()
         Dim oForm = MainWithDatabase()
         Try
-            Dim p = OpenWerbeo(oForm, Export, 201)
+            Dim cmdMapping = OpenWerbeo(oForm, Export, 201)
             Dim oRows As New List(Of String)
             Dim nLeftOpen As Long = -1
-            WithDialogs(Sub() p.PerformClick(),
+            WithDialogs(Sub() cmdMapping.PerformClick(),
                         Sub(f)
                             Dim d = CType(f, frmMappingArtenWerbeoDevEx)
                             Dim e = d.AccordionControlElement
@@ -291,8 +292,7 @@ Public Class CloudWerbeoTests
             Assert.Contains("105=2001 Bufo bufo", oRows)
             Assert.Contains("101=0 - keine Art gefunden -", oRows)
             ' MappingChanged saved the configuration.
-            Dim oItem = File.ReadAllText(ConfigFile())
-            Assert.Contains("Bufo bufo", oItem)
+            Assert.Contains("Bufo bufo", File.ReadAllText(ConfigFile()))
         Finally
             CloseMain(oForm)
         End Try
@@ -308,18 +308,18 @@ Public Class CloudWerbeoTests
             With oForm.Service_ProxySettings : .Modus = 2 : .Adresse = "proxy.example.org" : .Port = "3128" : End With
             Save(oForm)
             Section(oForm, Cloud)
-            Dim Go = Function() WithDialogs(Sub() oForm.Service_Cloud.cmdCloudEditUserData.PerformClick(), Login("Tester#125", "geheim"), Answer(DialogResult.OK))
-            Dim oTexts = Go()
+            Dim SignIn = Function() WithDialogs(Sub() oForm.Service_Cloud.cmdCloudEditUserData.PerformClick(), Login("Tester#125", "geheim"), Answer(DialogResult.OK))
+            Dim oTexts = SignIn()
             Assert.Contains(oTexts, Function(s) s.Contains("Ihre MultiBaseCS Version ist veraltet."))
             ' CloudCheck handed the proxy over: web requests now go through it.
             Assert.Equal("http://proxy.example.org:3128/", Net.WebRequest.DefaultWebProxy.GetProxy(New Uri("http://cloud.example.org/")).ToString)
             ' Service unreachable: the web check skips the version query and the login reports it; without the check the query fails.
             File.Delete(sData)
             oForm.Service_Bearbeitung.chkWebConnectionCheck.Checked = True
-            oTexts = Go()
+            oTexts = SignIn()
             Assert.Contains(oTexts, Function(s) s.Contains("Fehlercode: -3"))
             oForm.Service_Bearbeitung.chkWebConnectionCheck.Checked = False
-            oTexts = Go()
+            oTexts = SignIn()
             Assert.Contains(oTexts, Function(s) s.Contains("nicht erreichbar") AndAlso Not s.Contains("Fehlercode"))
         Finally
             CloseMain(oForm)
@@ -331,21 +331,21 @@ Public Class CloudWerbeoTests
         Dim oForm = MainWithDatabase()
         Try
             Section(oForm, Import)
-            Dim i = oForm.Service_Werbeo_Import
+            Dim oImport = oForm.Service_Werbeo_Import
             Dim nRows As Integer
-            WithDialogs(Sub() ClickButton(i.txtHerkunft), Sub(f)
+            WithDialogs(Sub() ClickButton(oImport.txtHerkunft), Sub(f)
                                                              nRows = AllControls(f).OfType(Of DataGridView).First().Rows.Count
                                                              Choose("Kartierung")(f)
                                                          End Sub)
             Assert.Equal(3, nRows) ' the deleted origin is not offered
-            Assert.Equal("Kartierung 2020", i.txtHerkunft.Value)
-            WithDialogs(Sub() ClickButton(i.txtDatumStart), PickDate(#3/1/2024#))
-            WithDialogs(Sub() ClickButton(i.txtDatumEnde), PickDate(#10/31/2024#))
+            Assert.Equal("Kartierung 2020", oImport.txtHerkunft.Value)
+            WithDialogs(Sub() ClickButton(oImport.txtDatumStart), PickDate(#3/1/2024#))
+            WithDialogs(Sub() ClickButton(oImport.txtDatumEnde), PickDate(#10/31/2024#))
             Save(oForm)
             oForm = Reopen(oForm)
             Section(oForm, Import)
-            i = oForm.Service_Werbeo_Import
-            Assert.Equal({"Kartierung 2020", "01.03.2024", "31.10.2024"}, {i.txtHerkunft.Value, i.txtDatumStart.Value, i.txtDatumEnde.Value})
+            oImport = oForm.Service_Werbeo_Import
+            Assert.Equal({"Kartierung 2020", "01.03.2024", "31.10.2024"}, {oImport.txtHerkunft.Value, oImport.txtDatumStart.Value, oImport.txtDatumEnde.Value})
         Finally
             CloseMain(oForm)
         End Try
@@ -355,11 +355,11 @@ Public Class CloudWerbeoTests
     Public Sub MappingImportAddsTaxaMatchesChoosesAndRemoves()
         Dim oForm = MainWithDatabase()
         Try
-            Dim p = OpenWerbeo(oForm, Import, 202)
+            Dim cmdMapping = OpenWerbeo(oForm, Import, 202)
             Dim oRows As List(Of String) = Nothing, oPicked As List(Of String) = Nothing, oTexts As List(Of String) = Nothing
             Dim nLeftOpen As Long = -1
             ' The handler runs inside the timer's tick: the dialogs it opens need their own timer (Inside).
-            WithDialogs(Sub() p.PerformClick(),
+            WithDialogs(Sub() cmdMapping.PerformClick(),
                         Sub(f)
                             Dim d = CType(f, frmMappingArtenWerbeoDevEx)
                             Dim e = d.AccordionControlElement
@@ -390,9 +390,9 @@ Public Class CloudWerbeoTests
     Public Sub MappingExportChoosesTaxonInSearchDialog()
         Dim oForm = MainWithDatabase()
         Try
-            Dim p = OpenWerbeo(oForm, Export, 201)
+            Dim cmdMapping = OpenWerbeo(oForm, Export, 201)
             Dim oRows As List(Of String) = Nothing
-            WithDialogs(Sub() p.PerformClick(),
+            WithDialogs(Sub() cmdMapping.PerformClick(),
                         Sub(f)
                             Dim d = CType(f, frmMappingArtenWerbeoDevEx)
                             ClickContext(d.AccordionControlElement, 1)

@@ -304,7 +304,7 @@ Public Class ConfigurationTests
             WithDialogs(Sub() .Service_BenutzerSQL.cmdUserSQLAdd.PerformClick(), Input("DELETE FROM tblTemp"))
             .Service_BenutzerSQL.lstSQL.SelectedIndex = 1
             WithDialogs(Sub() .Service_BenutzerSQL.cmdUserSQLRemove.PerformClick(), Answer(DialogResult.Yes))
-            Section(oForm, 10) : .Service_Sicherungen.txtBackupPath.Value = "/tmp/sicherung" : .Service_Sicherungen.cboBackupIntervall.Value = 2
+            Section(oForm, 10) : .Service_Sicherungen.txtBackupPath.Value = "/tmp/sicherung" : .Service_Sicherungen.cboBackupIntervall.Value = clsMBCSServiceItem.eBackupIntervall.Woechentlich
             For Each oPath As Control In {.Service_Sicherungen.txtBackupPath, .Service_Sicherungen.txtBackupCopyPath}
                 ' The directory fields browse for a folder.
                 Assert.Contains("Bitte wählen Sie einen Pfad für die", WithDialogs(Sub() AllControls(oPath).OfType(Of Button).First.PerformClick()).Single)

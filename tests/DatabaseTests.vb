@@ -1,4 +1,4 @@
-' Tests of the database jobs (issue 4) on the PostgreSQL stand-in: Verbindung testen, the resets, the Herkunft choice and the figures of the logs mail.
+' Tests of the database jobs on the PostgreSQL stand-in: Verbindung testen, the resets, the Herkunft choice and the figures of the logs mail.
 Imports MBCS_Service_Config
 Imports NORNERIO.Standard.Controls.DevEx
 
@@ -30,8 +30,8 @@ Public Class DatabaseTests
         WithDialogs(Sub() AllControls(Box).OfType(Of Button).First().PerformClick(), ConnectionDialog(Server))
     End Sub
 
-    Private Sub Section(ByVal oForm As frmMain, ByVal Index As Integer)
-        oForm.lstProperties.SelectedIndex = Index - 1
+    Private Sub Section(ByVal oForm As frmMain, ByVal nSection As Integer)
+        oForm.lstProperties.SelectedIndex = nSection - 1
         Application.DoEvents()
     End Sub
 
@@ -243,29 +243,29 @@ Public Class DatabaseTests
     Public Sub UnreachableDatabaseGivesEachJobsOwnMessage()
         Dim oForm = Open("localhost:1")
         Try
-            Const sNone As String = "Es konnte keine Verbindung zur Datenbank hergestellt werden."
-            Const sNone2 As String = "Es konnte keine Datenbankverbindung hergestellt werden."
+            Const sNoConnection As String = "Es konnte keine Verbindung zur Datenbank hergestellt werden."
+            Const sNoDatabaseConnection As String = "Es konnte keine Datenbankverbindung hergestellt werden."
             Section(oForm, 1)
             Assert.Contains("Das Testen der Verbindung war nicht erfolgreich.", Click(oForm.Service_Bearbeitung.cmdCheckConnection).Single())
             Section(oForm, 3)
-            Assert.Contains(sNone, Click(oForm.Service_Geofeatures.cmdResetGeometry).Single())
+            Assert.Contains(sNoConnection, Click(oForm.Service_Geofeatures.cmdResetGeometry).Single())
             Section(oForm, 4)
-            Assert.Contains(sNone, Click(oForm.Service_DatenRegionen.cmdResetDatenRegionen).Single())
+            Assert.Contains(sNoConnection, Click(oForm.Service_DatenRegionen.cmdResetDatenRegionen).Single())
             Section(oForm, 5)
             TransferTarget(oForm.Service_DatenTransfer.txtDatenTransferConnectionString, "localhost:1")
-            Assert.Contains(sNone, Click(oForm.Service_DatenTransfer.cmdResetDatenTransfer).Single())
+            Assert.Contains(sNoConnection, Click(oForm.Service_DatenTransfer.cmdResetDatenTransfer).Single())
             Section(oForm, 6)
             TransferTarget(oForm.Service_DatenTransferTransponiert.txtDatenTransferConnectionString, "localhost:1")
-            Assert.Contains(sNone, Click(oForm.Service_DatenTransferTransponiert.cmdResetDatenTransfer).Single())
+            Assert.Contains(sNoConnection, Click(oForm.Service_DatenTransferTransponiert.cmdResetDatenTransfer).Single())
             Section(oForm, 7)
-            Assert.Contains(sNone2, Click(oForm.Service_Cloud.cmdCloudResetUpload).Single())
-            Assert.Contains(sNone2, Click(oForm.Service_Cloud.cmdCloudResetDownload).Single())
+            Assert.Contains(sNoDatabaseConnection, Click(oForm.Service_Cloud.cmdCloudResetUpload).Single())
+            Assert.Contains(sNoDatabaseConnection, Click(oForm.Service_Cloud.cmdCloudResetDownload).Single())
             Section(oForm, 8)
             WerbeoLogin(oForm.Service_Werbeo_Export)
-            Assert.Contains(sNone2, Click(oForm.Service_Werbeo_Export.cmdResetExport).Single())
+            Assert.Contains(sNoDatabaseConnection, Click(oForm.Service_Werbeo_Export.cmdResetExport).Single())
             Section(oForm, 9)
             WerbeoLogin(oForm.Service_Werbeo_Import)
-            Assert.Contains(sNone2, Click(oForm.Service_Werbeo_Import.cmdResetImport).Last())
+            Assert.Contains(sNoDatabaseConnection, Click(oForm.Service_Werbeo_Import.cmdResetImport).Last())
             Dim oButton = AllControls(oForm.Service_Werbeo_Import.txtHerkunft).OfType(Of Button).First()
             Assert.Contains("Es konnte keine Datenbankverbindung zur ausgewählten MultiBaseCS Datenbank hergestellt werden.", Click(oButton).Last())
         Finally

@@ -6,7 +6,7 @@ Public Class GisTests
 
     ''' <summary>A shapefile made here: .shp header (100 bytes, shape type at byte 32), a .dbf with the columns, optionally a .prj.</summary>
     Private Function MakeShape(sName As String, nType As Integer, sPrj As String, ParamArray sColumns As String()) As String
-        Dim sFolder = Path.Combine(Path.GetTempPath(), "t6shp-" & Guid.NewGuid.ToString("N"))
+        Dim sFolder = Path.Combine(Path.GetTempPath(), "mbcs-shape-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(sFolder)
         Dim sShp = Path.Combine(sFolder, sName & ".shp")
         Dim b(99) As Byte

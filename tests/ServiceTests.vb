@@ -50,7 +50,7 @@ Public Class ServiceTests
         Return String.Join(",", {"Service starten", "Service neustarten", "Service beenden"}.Select(Function(c) If(ButtonEnabled(oForm, c), "1", "0")))
     End Function
 
-    Private Shared Sub WaitTicks(ByVal Seconds As Double)
+    Private Shared Sub WaitSeconds(ByVal Seconds As Double)
         Dim t As Date = Now.AddSeconds(Seconds)
         Do While Now < t
             Application.DoEvents()
@@ -70,11 +70,11 @@ Public Class ServiceTests
             Assert.Contains("Dienst beendet", Status(oForm))
             Assert.Equal("1,0,0", Buttons(oForm))
             SetService("MBCS_Service", "MultiBaseCS Service", "Running")
-            WaitTicks(3.5)
+            WaitSeconds(3.5)
             Assert.Contains("Dienst gestartet", Status(oForm))
             Assert.Equal("0,1,1", Buttons(oForm))
             File.Delete(Path.Combine(ScmDir, "MBCS_Service"))
-            WaitTicks(3.5)
+            WaitSeconds(3.5)
             Assert.Contains("ist nicht vorhanden", oForm.DevPanel.Text)
             Assert.Equal("0,0,0", Buttons(oForm))
         Finally
